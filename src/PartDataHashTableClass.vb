@@ -9,7 +9,7 @@ Public Class PartDataHashTableClass
             Return _PartDataHashTable
         End Get
     End Property
-    Private Sub Add(ByVal newPinItem As PinItem)
+    Friend Sub Add(ByVal newPinItem As PinItem)
         Dim key As String = newPinItem.PinNumber
         ' A duplicate pin number makes Hashtable.Add throw ArgumentException, so each pin number
         ' may be added only once.

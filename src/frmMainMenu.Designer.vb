@@ -19,37 +19,119 @@ Partial Class frmMainMenu
     'Do not modify it using the code editor.
     Friend WithEvents mnuMain As System.Windows.Forms.MenuStrip
     Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenNetlist As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNetAndPin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPinAndNet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNetOnly As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPinAndConnections As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuHideVoltageNets As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowNoConnectPins As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowPinDescription As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHelpWeb As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAbout As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents txtReport As System.Windows.Forms.TextBox
+    Friend WithEvents pnlOptions As System.Windows.Forms.Panel
+    Friend WithEvents lblColumns As System.Windows.Forms.Label
+    Friend WithEvents numColumns As System.Windows.Forms.NumericUpDown
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.mnuMain = New System.Windows.Forms.MenuStrip()
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuOpenNetlist = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuExit = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuView = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuNetAndPin = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPinAndNet = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuNetOnly = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPinAndConnections = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuViewSeparator = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuHideVoltageNets = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuShowNoConnectPins = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuShowPinDescription = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHelp = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHelpWeb = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuAbout = New System.Windows.Forms.ToolStripMenuItem()
         Me.txtReport = New System.Windows.Forms.TextBox()
+        Me.pnlOptions = New System.Windows.Forms.Panel()
+        Me.lblColumns = New System.Windows.Forms.Label()
+        Me.numColumns = New System.Windows.Forms.NumericUpDown()
         Me.mnuMain.SuspendLayout()
+        Me.pnlOptions.SuspendLayout()
+        CType(Me.numColumns, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuHelp})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuView, Me.mnuHelp})
         Me.mnuMain.Name = "mnuMain"
         '
         'mnuFile
         '
-        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuExit})
+        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuOpenNetlist, Me.mnuExit})
         Me.mnuFile.Name = "mnuFile"
         Me.mnuFile.Text = "&File"
+        '
+        'mnuOpenNetlist
+        '
+        Me.mnuOpenNetlist.Name = "mnuOpenNetlist"
+        Me.mnuOpenNetlist.Text = "&Open Netlist..."
         '
         'mnuExit
         '
         Me.mnuExit.Name = "mnuExit"
         Me.mnuExit.Text = "E&xit"
+        '
+        'mnuView
+        '
+        Me.mnuView.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuNetAndPin, Me.mnuPinAndNet, Me.mnuNetOnly, Me.mnuPinAndConnections, Me.mnuViewSeparator, Me.mnuHideVoltageNets, Me.mnuShowNoConnectPins, Me.mnuShowPinDescription})
+        Me.mnuView.Name = "mnuView"
+        Me.mnuView.Text = "&View"
+        '
+        'mnuNetAndPin
+        '
+        Me.mnuNetAndPin.Checked = True
+        Me.mnuNetAndPin.Name = "mnuNetAndPin"
+        Me.mnuNetAndPin.Tag = ShowDisplayBy.NetAndPin
+        Me.mnuNetAndPin.Text = "Net And Pin"
+        '
+        'mnuPinAndNet
+        '
+        Me.mnuPinAndNet.Name = "mnuPinAndNet"
+        Me.mnuPinAndNet.Tag = ShowDisplayBy.PinAndNet
+        Me.mnuPinAndNet.Text = "Pin And Net"
+        '
+        'mnuNetOnly
+        '
+        Me.mnuNetOnly.Name = "mnuNetOnly"
+        Me.mnuNetOnly.Tag = ShowDisplayBy.NetOnly
+        Me.mnuNetOnly.Text = "Net Only"
+        '
+        'mnuPinAndConnections
+        '
+        Me.mnuPinAndConnections.Name = "mnuPinAndConnections"
+        Me.mnuPinAndConnections.Tag = ShowDisplayBy.PinAndConnections
+        Me.mnuPinAndConnections.Text = "Pin And Connections"
+        '
+        'mnuHideVoltageNets
+        '
+        Me.mnuHideVoltageNets.CheckOnClick = True
+        Me.mnuHideVoltageNets.Name = "mnuHideVoltageNets"
+        Me.mnuHideVoltageNets.Text = "Hide Voltage Nets"
+        '
+        'mnuShowNoConnectPins
+        '
+        Me.mnuShowNoConnectPins.CheckOnClick = True
+        Me.mnuShowNoConnectPins.Name = "mnuShowNoConnectPins"
+        Me.mnuShowNoConnectPins.Text = "Show No Connect Pins"
+        '
+        'mnuShowPinDescription
+        '
+        Me.mnuShowPinDescription.CheckOnClick = True
+        Me.mnuShowPinDescription.Name = "mnuShowPinDescription"
+        Me.mnuShowPinDescription.Text = "Show Pin Description"
         '
         'mnuHelp
         '
@@ -79,16 +161,43 @@ Partial Class frmMainMenu
         Me.txtReport.WordWrap = False
         Me.txtReport.TabIndex = 0
         '
+        'pnlOptions
+        '
+        Me.pnlOptions.Controls.Add(Me.lblColumns)
+        Me.pnlOptions.Controls.Add(Me.numColumns)
+        Me.pnlOptions.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlOptions.Name = "pnlOptions"
+        Me.pnlOptions.Size = New System.Drawing.Size(800, 30)
+        '
+        'lblColumns
+        '
+        Me.lblColumns.Location = New System.Drawing.Point(8, 8)
+        Me.lblColumns.Name = "lblColumns"
+        Me.lblColumns.Size = New System.Drawing.Size(72, 16)
+        Me.lblColumns.Text = "Pin Columns"
+        '
+        'numColumns
+        '
+        Me.numColumns.Location = New System.Drawing.Point(80, 5)
+        Me.numColumns.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.numColumns.Name = "numColumns"
+        Me.numColumns.Size = New System.Drawing.Size(48, 20)
+        Me.numColumns.TabIndex = 1
+        Me.numColumns.Value = New Decimal(New Integer() {8, 0, 0, 0})
+        '
         'frmMainMenu
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(800, 600)
         Me.Controls.Add(Me.txtReport)
+        Me.Controls.Add(Me.pnlOptions)
         Me.Controls.Add(Me.mnuMain)
         Me.MainMenuStrip = Me.mnuMain
         Me.Name = "frmMainMenu"
         Me.Text = "Netlist Organiser"
         Me.mnuMain.ResumeLayout(False)
+        Me.pnlOptions.ResumeLayout(False)
+        CType(Me.numColumns, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
