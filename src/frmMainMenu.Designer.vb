@@ -20,6 +20,7 @@ Partial Class frmMainMenu
     Friend WithEvents mnuMain As System.Windows.Forms.MenuStrip
     Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuOpenNetlist As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenCompareNetlist As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuView As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuNetAndPin As System.Windows.Forms.ToolStripMenuItem
@@ -30,6 +31,12 @@ Partial Class frmMainMenu
     Friend WithEvents mnuHideVoltageNets As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuShowNoConnectPins As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuShowPinDescription As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCompare As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFindDifferences As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCompareSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuIgnoreQuotes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuIgnoreNetNameOnlyChanges As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuIgnorePin1And2Swaps As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHelpWeb As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAbout As System.Windows.Forms.ToolStripMenuItem
@@ -41,6 +48,7 @@ Partial Class frmMainMenu
         Me.mnuMain = New System.Windows.Forms.MenuStrip()
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuOpenNetlist = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuOpenCompareNetlist = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuExit = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuView = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuNetAndPin = New System.Windows.Forms.ToolStripMenuItem()
@@ -51,6 +59,12 @@ Partial Class frmMainMenu
         Me.mnuHideVoltageNets = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuShowNoConnectPins = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuShowPinDescription = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCompare = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFindDifferences = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCompareSeparator = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuIgnoreQuotes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuIgnoreNetNameOnlyChanges = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuIgnorePin1And2Swaps = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHelp = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHelpWeb = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuAbout = New System.Windows.Forms.ToolStripMenuItem()
@@ -65,12 +79,12 @@ Partial Class frmMainMenu
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuView, Me.mnuHelp})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuView, Me.mnuCompare, Me.mnuHelp})
         Me.mnuMain.Name = "mnuMain"
         '
         'mnuFile
         '
-        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuOpenNetlist, Me.mnuExit})
+        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuOpenNetlist, Me.mnuOpenCompareNetlist, Me.mnuExit})
         Me.mnuFile.Name = "mnuFile"
         Me.mnuFile.Text = "&File"
         '
@@ -78,6 +92,11 @@ Partial Class frmMainMenu
         '
         Me.mnuOpenNetlist.Name = "mnuOpenNetlist"
         Me.mnuOpenNetlist.Text = "&Open Netlist..."
+        '
+        'mnuOpenCompareNetlist
+        '
+        Me.mnuOpenCompareNetlist.Name = "mnuOpenCompareNetlist"
+        Me.mnuOpenCompareNetlist.Text = "Open &Compare Netlist..."
         '
         'mnuExit
         '
@@ -132,6 +151,35 @@ Partial Class frmMainMenu
         Me.mnuShowPinDescription.CheckOnClick = True
         Me.mnuShowPinDescription.Name = "mnuShowPinDescription"
         Me.mnuShowPinDescription.Text = "Show Pin Description"
+        '
+        'mnuCompare
+        '
+        Me.mnuCompare.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFindDifferences, Me.mnuCompareSeparator, Me.mnuIgnoreQuotes, Me.mnuIgnoreNetNameOnlyChanges, Me.mnuIgnorePin1And2Swaps})
+        Me.mnuCompare.Name = "mnuCompare"
+        Me.mnuCompare.Text = "&Compare"
+        '
+        'mnuFindDifferences
+        '
+        Me.mnuFindDifferences.Name = "mnuFindDifferences"
+        Me.mnuFindDifferences.Text = "Find Differences"
+        '
+        'mnuIgnoreQuotes
+        '
+        Me.mnuIgnoreQuotes.CheckOnClick = True
+        Me.mnuIgnoreQuotes.Name = "mnuIgnoreQuotes"
+        Me.mnuIgnoreQuotes.Text = "Ignore Quotes"
+        '
+        'mnuIgnoreNetNameOnlyChanges
+        '
+        Me.mnuIgnoreNetNameOnlyChanges.CheckOnClick = True
+        Me.mnuIgnoreNetNameOnlyChanges.Name = "mnuIgnoreNetNameOnlyChanges"
+        Me.mnuIgnoreNetNameOnlyChanges.Text = "Ignore Net Name Only Changes"
+        '
+        'mnuIgnorePin1And2Swaps
+        '
+        Me.mnuIgnorePin1And2Swaps.CheckOnClick = True
+        Me.mnuIgnorePin1And2Swaps.Name = "mnuIgnorePin1And2Swaps"
+        Me.mnuIgnorePin1And2Swaps.Text = "Ignore Pin 1 And 2 Swaps"
         '
         'mnuHelp
         '
