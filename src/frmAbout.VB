@@ -135,7 +135,7 @@ Public Class DataComparer
                         Return String.Compare(itemA.NetNameLetters, itemB.NetNameLetters)
                     End If
                 Else
-                    Return CType(itemA.DisplayField, Integer) > CType(itemB.DisplayField, Integer)
+                    Return CType(itemA.DisplayField, Integer) - CType(itemB.DisplayField, Integer)
                 End If
         End Select
     End Function

@@ -37,6 +37,18 @@ Public Class CompareTests
     End Sub
 
     <Fact>
+    Public Sub ByNetListingFollowsInputNetsWithDeletedPinsLast()
+        Dim Lines As List(Of String) = FindDifferences(False, False, False)
+        Dim Row As Integer = Lines.IndexOf("Input Net Compare Net Pin Comments") + 2
+        Dim Nets As New List(Of String)
+        Do While Lines(Row) <> ""
+            Nets.Add(Lines(Row).Split(" "c)(0))
+            Row += 1
+        Loop
+        Assert.Equal(New String() {"CLK_P", "CLK_P_B", "DATA1", "DATA1", "DATA1", "GND", "RESET", "VCC", "VCC", "VCC", "VCC", ""}, Nets)
+    End Sub
+
+    <Fact>
     Public Sub EachOptionRemovesItsChanges()
         Dim Lines As List(Of String) = FindDifferences(True, False, False)
         Assert.DoesNotContain(Lines, Function(l) l.Contains("'VCC'"))
