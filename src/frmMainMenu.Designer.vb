@@ -31,6 +31,17 @@ Partial Class frmMainMenu
     Friend WithEvents mnuHideVoltageNets As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuShowNoConnectPins As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuShowPinDescription As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchComponents As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchComponentsWithConnections As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchNets As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchTwoPinsOnOneNet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchNetsWithOneComponent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchNoConnectPins As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchPinCount As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchSuffix As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuShowAll As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCompare As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuFindDifferences As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCompareSeparator As System.Windows.Forms.ToolStripSeparator
@@ -44,6 +55,12 @@ Partial Class frmMainMenu
     Friend WithEvents pnlOptions As System.Windows.Forms.Panel
     Friend WithEvents lblColumns As System.Windows.Forms.Label
     Friend WithEvents numColumns As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblSearch As System.Windows.Forms.Label
+    Friend WithEvents txtSearch As System.Windows.Forms.TextBox
+    Friend WithEvents lblPinCount As System.Windows.Forms.Label
+    Friend WithEvents numLowPins As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblPinCountTo As System.Windows.Forms.Label
+    Friend WithEvents numHighPins As System.Windows.Forms.NumericUpDown
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.mnuMain = New System.Windows.Forms.MenuStrip()
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem()
@@ -59,6 +76,17 @@ Partial Class frmMainMenu
         Me.mnuHideVoltageNets = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuShowNoConnectPins = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuShowPinDescription = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearch = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchComponents = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchComponentsWithConnections = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchNets = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchTwoPinsOnOneNet = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchNetsWithOneComponent = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchNoConnectPins = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchPinCount = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchSuffix = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSearchSeparator = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuShowAll = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCompare = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuFindDifferences = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCompareSeparator = New System.Windows.Forms.ToolStripSeparator()
@@ -72,14 +100,22 @@ Partial Class frmMainMenu
         Me.pnlOptions = New System.Windows.Forms.Panel()
         Me.lblColumns = New System.Windows.Forms.Label()
         Me.numColumns = New System.Windows.Forms.NumericUpDown()
+        Me.lblSearch = New System.Windows.Forms.Label()
+        Me.txtSearch = New System.Windows.Forms.TextBox()
+        Me.lblPinCount = New System.Windows.Forms.Label()
+        Me.numLowPins = New System.Windows.Forms.NumericUpDown()
+        Me.lblPinCountTo = New System.Windows.Forms.Label()
+        Me.numHighPins = New System.Windows.Forms.NumericUpDown()
         Me.mnuMain.SuspendLayout()
         Me.pnlOptions.SuspendLayout()
         CType(Me.numColumns, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.numLowPins, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.numHighPins, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuView, Me.mnuCompare, Me.mnuHelp})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuView, Me.mnuSearch, Me.mnuCompare, Me.mnuHelp})
         Me.mnuMain.Name = "mnuMain"
         '
         'mnuFile
@@ -152,6 +188,57 @@ Partial Class frmMainMenu
         Me.mnuShowPinDescription.Name = "mnuShowPinDescription"
         Me.mnuShowPinDescription.Text = "Show Pin Description"
         '
+        'mnuSearch
+        '
+        Me.mnuSearch.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSearchComponents, Me.mnuSearchComponentsWithConnections, Me.mnuSearchNets, Me.mnuSearchTwoPinsOnOneNet, Me.mnuSearchNetsWithOneComponent, Me.mnuSearchNoConnectPins, Me.mnuSearchPinCount, Me.mnuSearchSuffix, Me.mnuSearchSeparator, Me.mnuShowAll})
+        Me.mnuSearch.Name = "mnuSearch"
+        Me.mnuSearch.Text = "&Search"
+        '
+        'mnuSearchComponents
+        '
+        Me.mnuSearchComponents.Name = "mnuSearchComponents"
+        Me.mnuSearchComponents.Text = "Components"
+        '
+        'mnuSearchComponentsWithConnections
+        '
+        Me.mnuSearchComponentsWithConnections.Name = "mnuSearchComponentsWithConnections"
+        Me.mnuSearchComponentsWithConnections.Text = "Components With Connections"
+        '
+        'mnuSearchNets
+        '
+        Me.mnuSearchNets.Name = "mnuSearchNets"
+        Me.mnuSearchNets.Text = "Nets"
+        '
+        'mnuSearchTwoPinsOnOneNet
+        '
+        Me.mnuSearchTwoPinsOnOneNet.Name = "mnuSearchTwoPinsOnOneNet"
+        Me.mnuSearchTwoPinsOnOneNet.Text = "Components With Two Pins On One Net"
+        '
+        'mnuSearchNetsWithOneComponent
+        '
+        Me.mnuSearchNetsWithOneComponent.Name = "mnuSearchNetsWithOneComponent"
+        Me.mnuSearchNetsWithOneComponent.Text = "Nets With One Component"
+        '
+        'mnuSearchNoConnectPins
+        '
+        Me.mnuSearchNoConnectPins.Name = "mnuSearchNoConnectPins"
+        Me.mnuSearchNoConnectPins.Text = "No Connect Pins"
+        '
+        'mnuSearchPinCount
+        '
+        Me.mnuSearchPinCount.Name = "mnuSearchPinCount"
+        Me.mnuSearchPinCount.Text = "Nets With Pin Count"
+        '
+        'mnuSearchSuffix
+        '
+        Me.mnuSearchSuffix.Name = "mnuSearchSuffix"
+        Me.mnuSearchSuffix.Text = "Nets With _XXXXXX Suffix"
+        '
+        'mnuShowAll
+        '
+        Me.mnuShowAll.Name = "mnuShowAll"
+        Me.mnuShowAll.Text = "Show All"
+        '
         'mnuCompare
         '
         Me.mnuCompare.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFindDifferences, Me.mnuCompareSeparator, Me.mnuIgnoreQuotes, Me.mnuIgnoreNetNameOnlyChanges, Me.mnuIgnorePin1And2Swaps})
@@ -213,6 +300,12 @@ Partial Class frmMainMenu
         '
         Me.pnlOptions.Controls.Add(Me.lblColumns)
         Me.pnlOptions.Controls.Add(Me.numColumns)
+        Me.pnlOptions.Controls.Add(Me.lblSearch)
+        Me.pnlOptions.Controls.Add(Me.txtSearch)
+        Me.pnlOptions.Controls.Add(Me.lblPinCount)
+        Me.pnlOptions.Controls.Add(Me.numLowPins)
+        Me.pnlOptions.Controls.Add(Me.lblPinCountTo)
+        Me.pnlOptions.Controls.Add(Me.numHighPins)
         Me.pnlOptions.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlOptions.Name = "pnlOptions"
         Me.pnlOptions.Size = New System.Drawing.Size(800, 30)
@@ -233,6 +326,52 @@ Partial Class frmMainMenu
         Me.numColumns.TabIndex = 1
         Me.numColumns.Value = New Decimal(New Integer() {8, 0, 0, 0})
         '
+        'lblSearch
+        '
+        Me.lblSearch.Location = New System.Drawing.Point(144, 8)
+        Me.lblSearch.Name = "lblSearch"
+        Me.lblSearch.Size = New System.Drawing.Size(72, 16)
+        Me.lblSearch.Text = "Search Text"
+        '
+        'txtSearch
+        '
+        Me.txtSearch.Location = New System.Drawing.Point(216, 5)
+        Me.txtSearch.Name = "txtSearch"
+        Me.txtSearch.Size = New System.Drawing.Size(240, 20)
+        Me.txtSearch.TabIndex = 2
+        '
+        'lblPinCount
+        '
+        Me.lblPinCount.Location = New System.Drawing.Point(472, 8)
+        Me.lblPinCount.Name = "lblPinCount"
+        Me.lblPinCount.Size = New System.Drawing.Size(96, 16)
+        Me.lblPinCount.Text = "Pin Count From"
+        '
+        'numLowPins
+        '
+        Me.numLowPins.Location = New System.Drawing.Point(568, 5)
+        Me.numLowPins.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
+        Me.numLowPins.Name = "numLowPins"
+        Me.numLowPins.Size = New System.Drawing.Size(64, 20)
+        Me.numLowPins.TabIndex = 3
+        Me.numLowPins.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
+        'lblPinCountTo
+        '
+        Me.lblPinCountTo.Location = New System.Drawing.Point(640, 8)
+        Me.lblPinCountTo.Name = "lblPinCountTo"
+        Me.lblPinCountTo.Size = New System.Drawing.Size(24, 16)
+        Me.lblPinCountTo.Text = "To"
+        '
+        'numHighPins
+        '
+        Me.numHighPins.Location = New System.Drawing.Point(664, 5)
+        Me.numHighPins.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
+        Me.numHighPins.Name = "numHighPins"
+        Me.numHighPins.Size = New System.Drawing.Size(64, 20)
+        Me.numHighPins.TabIndex = 4
+        Me.numHighPins.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        '
         'frmMainMenu
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
@@ -246,6 +385,8 @@ Partial Class frmMainMenu
         Me.mnuMain.ResumeLayout(False)
         Me.pnlOptions.ResumeLayout(False)
         CType(Me.numColumns, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.numLowPins, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.numHighPins, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

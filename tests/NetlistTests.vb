@@ -12,7 +12,7 @@ Public Class NetlistTests
         OpenNetlist("board.net")
         Dim main As frmMainMenu = OpenNetlist("board.net")
 
-        Assert.Equal(20, main.NetlistData.Count)
+        Assert.Equal(22, main.NetlistData.Count)
         Dim Item As NetlistItem = Pin(main, "R3.2")
         Assert.Equal("DATA10", Item.NetName)
         Assert.Equal("DATA", Item.NetNameLetters)
@@ -28,10 +28,10 @@ Public Class NetlistTests
 
         Dim Net As NetlistReference = main.NetlistHash("CLK_P")
         Assert.Equal(3, Net.NoOfPins)
-        Assert.Equal(9, main.NetlistHash.NetListHashTable.Count)
+        Assert.Equal(10, main.NetlistHash.NetListHashTable.Count)
         Assert.True(CType(main.np.PropertyNetHashTable("VOLTAGE"), Hashtable).ContainsKey("VCC"))
         Assert.Equal("CLK", main.np.dvPropertiesTable.Table.Rows.Find("CLK_N")("DIFFERENTIAL_PAIR"))
-        Assert.Equal(9, main.np.NetTable.Count)
+        Assert.Equal(10, main.np.NetTable.Count)
     End Sub
 
     <Fact>
@@ -40,7 +40,7 @@ Public Class NetlistTests
         main.numColumns.Value = 2
         Dim Lines As List(Of String) = ReportLines(main)
         ' DATA2 comes before DATA10; a net wraps after two pins; no-connect pins are hidden
-        Assert.True(Lines.IndexOf("DATA2 U1.2 ") < Lines.IndexOf("DATA10 R3.2 U1.1 "))
+        Assert.True(Lines.IndexOf("DATA2 U1.2 U1.8 ") < Lines.IndexOf("DATA10 R3.2 U1.1 "))
         Assert.Contains("CLK_P R1.1 U1.3 ", Lines)
         Assert.Contains("CLK_P U2.12 ", Lines)
         Assert.DoesNotContain(Lines, Function(l) l.Contains("U2.8"))
