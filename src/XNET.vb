@@ -266,6 +266,8 @@ Module XNET
                     ' relabelled below.
                     r.Item(NetPropID.XNetDiffPair) = r.Item(NetPropID.DiffPair)
                 End If
+                ' Committed like the grouped rows below, so the new columns do not show as edits.
+                r.AcceptChanges()
             Next
         End If
 

@@ -48,6 +48,10 @@ Partial Class frmMainMenu
     Friend WithEvents mnuIgnoreQuotes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuIgnoreNetNameOnlyChanges As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuIgnorePin1And2Swaps As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTools As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPropertyEditor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReportExplorer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuConvertCSV As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHelpWeb As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAbout As System.Windows.Forms.ToolStripMenuItem
@@ -93,6 +97,10 @@ Partial Class frmMainMenu
         Me.mnuIgnoreQuotes = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuIgnoreNetNameOnlyChanges = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuIgnorePin1And2Swaps = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuTools = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPropertyEditor = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuReportExplorer = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuConvertCSV = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHelp = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHelpWeb = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuAbout = New System.Windows.Forms.ToolStripMenuItem()
@@ -115,7 +123,7 @@ Partial Class frmMainMenu
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuView, Me.mnuSearch, Me.mnuCompare, Me.mnuHelp})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuView, Me.mnuSearch, Me.mnuCompare, Me.mnuTools, Me.mnuHelp})
         Me.mnuMain.Name = "mnuMain"
         '
         'mnuFile
@@ -267,6 +275,27 @@ Partial Class frmMainMenu
         Me.mnuIgnorePin1And2Swaps.CheckOnClick = True
         Me.mnuIgnorePin1And2Swaps.Name = "mnuIgnorePin1And2Swaps"
         Me.mnuIgnorePin1And2Swaps.Text = "Ignore Pin 1 And 2 Swaps"
+        '
+        'mnuTools
+        '
+        Me.mnuTools.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPropertyEditor, Me.mnuReportExplorer, Me.mnuConvertCSV})
+        Me.mnuTools.Name = "mnuTools"
+        Me.mnuTools.Text = "&Tools"
+        '
+        'mnuPropertyEditor
+        '
+        Me.mnuPropertyEditor.Name = "mnuPropertyEditor"
+        Me.mnuPropertyEditor.Text = "Property Editor..."
+        '
+        'mnuReportExplorer
+        '
+        Me.mnuReportExplorer.Name = "mnuReportExplorer"
+        Me.mnuReportExplorer.Text = "Report Explorer..."
+        '
+        'mnuConvertCSV
+        '
+        Me.mnuConvertCSV.Name = "mnuConvertCSV"
+        Me.mnuConvertCSV.Text = "Convert CSV To OrCAD Update File..."
         '
         'mnuHelp
         '

@@ -7,7 +7,7 @@ Friend Module Dialogs
     Private WithEvents Clock As New Timer With {.Interval = 300}
 
     ''' <summary>
-    ''' Types text (unless Nothing) into the dialog's empty file name box, or else its text box,
+    ''' Types text (unless Nothing) into the dialog's file name box, or else its text box,
     ''' runs look on the dialog, then presses the button captioned button.
     ''' </summary>
     Sub Answer(ByVal text As String, ByVal button As String, Optional ByVal look As Action(Of Form) = Nothing)
@@ -22,7 +22,7 @@ Friend Module Dialogs
         If Steps.Count = 0 Then Clock.Stop()
         Dim all As List(Of Control) = AllControls(dialog)
         If answer(0) IsNot Nothing Then
-            Dim box As Control = all.Find(Function(c) TypeOf c Is ComboBox AndAlso c.Text = "")
+            Dim box As Control = all.Find(Function(c) TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
             If box Is Nothing Then box = all.Find(Function(c) TypeOf c Is TextBox)
             box.Text = answer(0)
         End If
