@@ -60,7 +60,10 @@ Public Class NetlistTests
         Assert.Equal(1, Lines.FindAll(Function(l) l = "VCC").Count)
 
         main.mnuPinAndConnections.PerformClick()
-        Assert.Contains("U1.3 CLK_P R1.1 ", ReportLines(main))
+        Lines = ReportLines(main)
+        Assert.Equal(New String() {"C1.1", "C1.2", "R1.1", "R1.2", "R2.1", "R2.2", "R3.1", "R3.2", "U1.1", "U1.2", "U1.3"}, _
+                     Lines.FindAll(Function(l) l Like "[CRU]#.#* *").ConvertAll(Function(l) l.Split(" "c)(0)).GetRange(0, 11).ToArray)
+        Assert.Contains("U1.3 CLK_P R1.1 ", Lines)
         main.numColumns.Value = 3
         Assert.Contains("U1.3 CLK_P R1.1 U2.12 ", ReportLines(main))
     End Sub
