@@ -252,6 +252,7 @@ Module NetLengthExplorer
                 Dim drview As DataRow
 
                 .UpdateMasterTable()
+                .dvFilteredPropertiesTable.Table.AcceptChanges()
 
                 'First Check if CPs already exists in table, if not add them
                 For Each strCP As String In .CustomProperties

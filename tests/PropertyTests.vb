@@ -162,6 +162,31 @@ Public Class PropertyTests
     End Sub
 
     <Fact>
+    Public Sub ASecondReportReplacesTheFirst()
+        Dim editor As frmPropertyEditor = OpenTool("xnet.net", "mnuReportExplorer")
+        Dialogs.Answer(DataFile("lengths_a.rpt"), "Open")
+        editor.btnReadAllegroRpt.PerformClick()
+        Dialogs.Answer(DataFile("lengths_b.rpt"), "Open")
+        editor.btnReadAllegroRpt.PerformClick()
+
+        Assert.Equal(1100, Row("CLK_P")("_NET_ETCH_LENGTH"))
+        Assert.Equal(250, Row("CLKB_P")("_NET_MANHATTAN_LENGTH"))
+        Assert.Equal(115, Row("CLK_N")("_NET_PERCENT_MANHATTEN"))
+        Assert.Equal(1400, Row("CLKB_P")("_XNET_ETCH_LENGTH"))
+        Assert.Equal("XNET Skew = Tol + 50. ", Row("CLKB_P").GetColumnError("_DIFFP_SKEW"))
+        Assert.False(Row("NET_A").HasErrors)
+
+        editor.radbtnChangedProperties.Checked = True
+        editor.btnUpdatePropertyDisplay.PerformClick()
+        Dim Shown As New List(Of String)
+        For Each r As DataRow In Netlist_Organiser.My.MyProject.Forms.frmMainMenu.np.dvFilteredPropertiesTable.Table.Rows
+            Shown.Add(r("NET_NAME"))
+        Next
+        Assert.Equal(New String() {"CLK_N", "CLK_P", "CLKB_N", "CLKB_P"}, Shown)
+        editor.Close()
+    End Sub
+
+    <Fact>
     Public Sub ConvertCsvWritesUpdateFile()
         Dim main As frmMainMenu = Netlist_Organiser.My.MyProject.Forms.frmMainMenu
         Dim name As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".upd")
