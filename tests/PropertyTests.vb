@@ -27,6 +27,18 @@ Public Class PropertyTests
         File.Delete(name)
     End Function
 
+    ''' <summary>
+    ''' Shows the nets With Errors and returns the names in the table shown.
+    ''' </summary>
+    Private Function NetsWithErrors(ByVal editor As frmPropertyEditor) As List(Of String)
+        NetsWithErrors = New List(Of String)
+        editor.radbtnChangedProperties.Checked = True
+        editor.btnUpdatePropertyDisplay.PerformClick()
+        For Each r As DataRow In Netlist_Organiser.My.MyProject.Forms.frmMainMenu.np.dvFilteredPropertiesTable.Table.Rows
+            NetsWithErrors.Add(r("NET_NAME"))
+        Next
+    End Function
+
     <Fact>
     Public Sub FindXNetsJoinsNetsThroughSeriesParts()
         Dim editor As frmPropertyEditor = OpenTool("xnet.net", "mnuPropertyEditor")
@@ -151,13 +163,7 @@ Public Class PropertyTests
         Assert.Equal("Net Tol +100", Row("NET_A").GetColumnError("_NET_ETCH_LENGTH"))
         Assert.False(Row("NET_B").HasErrors)
 
-        editor.radbtnChangedProperties.Checked = True
-        editor.btnUpdatePropertyDisplay.PerformClick()
-        Dim Shown As New List(Of String)
-        For Each r As DataRow In Netlist_Organiser.My.MyProject.Forms.frmMainMenu.np.dvFilteredPropertiesTable.Table.Rows
-            Shown.Add(r("NET_NAME"))
-        Next
-        Assert.Equal(New String() {"CLK_N", "CLK_P", "CLKB_N", "CLKB_P", "NET_A"}, Shown)
+        Assert.Equal(New String() {"CLK_N", "CLK_P", "CLKB_N", "CLKB_P", "NET_A"}, NetsWithErrors(editor))
         editor.Close()
     End Sub
 
@@ -176,13 +182,7 @@ Public Class PropertyTests
         Assert.Equal("XNET Skew = Tol + 50. ", Row("CLKB_P").GetColumnError("_DIFFP_SKEW"))
         Assert.False(Row("NET_A").HasErrors)
 
-        editor.radbtnChangedProperties.Checked = True
-        editor.btnUpdatePropertyDisplay.PerformClick()
-        Dim Shown As New List(Of String)
-        For Each r As DataRow In Netlist_Organiser.My.MyProject.Forms.frmMainMenu.np.dvFilteredPropertiesTable.Table.Rows
-            Shown.Add(r("NET_NAME"))
-        Next
-        Assert.Equal(New String() {"CLK_N", "CLK_P", "CLKB_N", "CLKB_P"}, Shown)
+        Assert.Equal(New String() {"CLK_N", "CLK_P", "CLKB_N", "CLKB_P"}, NetsWithErrors(editor))
         editor.Close()
     End Sub
 
