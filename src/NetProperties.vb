@@ -92,8 +92,9 @@ Module NetProperties
         Next chrTestChar
 
         ' The last net on a line has no following character to trigger the add above, so it is
-        ' stored here. Nothing is stored when no property name was read or carried on this line.
-        If strPropName <> "" Then 'this is to handle the end of a line with a single net.
+        ' stored here while its name or separator is the last thing read. Nothing is stored when
+        ' no property name was read or carried on this line, or when the line has no nets.
+        If strPropName <> "" And (CurrentState = ReadState.stateNetName Or CurrentState = ReadState.stateNextNetName) Then 'this is to handle the end of a line with a single net.
             NetProperties.AddNetProperty(DefinitionName, strPropName, strPropValue)
             strNextPropName = strPropName
             strNextPropValue = strPropValue
@@ -141,9 +142,8 @@ Module NetProperties
 
         PropertyTable.Clear()
         PropertyTable.MinimumCapacity = 100
-        ' With CaseSensitive off, two nets that differ only in case break the unique NET_NAME key,
-        ' and Rows.Add throws a ConstraintException.
-        PropertyTable.CaseSensitive = False
+        ' Net names are case sensitive, as in the netlist, so "CLK" and "clk" are two rows.
+        PropertyTable.CaseSensitive = True
 
         ItemCol = New DataColumn("NET_NAME", GetType(String))
         ItemCol.AllowDBNull = False

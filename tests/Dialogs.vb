@@ -15,6 +15,19 @@ Friend Module Dialogs
         Clock.Start()
     End Sub
 
+    ''' <summary>
+    ''' Runs act after the answers already queued, presses OK on a message that it shows beyond
+    ''' them and tells whether there was one.
+    ''' </summary>
+    Function MessageShown(ByVal act As Action) As Boolean
+        Dim Shown As Boolean = False
+        Answer(Nothing, "OK", Sub(f) Shown = True)
+        act()
+        Steps.Clear()
+        Clock.Stop()
+        Return Shown
+    End Function
+
     Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
         Dim dialog As Form = Application.OpenForms(Application.OpenForms.Count - 1)
         If Not dialog.Modal Then Return

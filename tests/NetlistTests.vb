@@ -35,6 +35,16 @@ Public Class NetlistTests
     End Sub
 
     <Fact>
+    Public Sub PropertyLinesWithoutNetsOrEndingInACommaAndNetsDifferingInCase()
+        Dim main As frmMainMenu = Netlist_Organiser.My.MyProject.Forms.frmMainMenu
+        main.Show()
+        Dialogs.Answer(DataFile("odd.net"), "Open")
+        Assert.False(Dialogs.MessageShown(Sub() main.mnuOpenNetlist.PerformClick()))
+        Assert.Equal("3.3", main.np.dvPropertiesTable.Table.Rows.Find("VCC")("VOLTAGE"))
+        Assert.Equal("", main.np.dvPropertiesTable.Table.Rows.Find("vcc")("VOLTAGE"))
+    End Sub
+
+    <Fact>
     Public Sub EachLayoutShowsTheNetlist()
         Dim main As frmMainMenu = OpenNetlist("board.net")
         main.numColumns.Value = 2
