@@ -297,20 +297,13 @@ Module NetProperties
                 NetSearchTable.Add(strSearchText)
             End If
         Else
-            ' Backslashes must be escaped first, or the backslashes added by the later
-            ' replacements would be doubled. Characters not listed here, such as ".", "(" or "?",
-            ' keep their regex meaning.
-            strSearchText = strSearchText.Replace("\", "\\")
-            strSearchText = strSearchText.Replace("+", "\+")
-            strSearchText = strSearchText.Replace("-", "\-")
-            strSearchText = strSearchText.Replace("#", "\#")
-            strSearchText = strSearchText.Replace("$", "\$")
-            strSearchText = strSearchText.Replace(ControlChars.Quote, "")
+            ' Every character but "*" is taken literally, such as ".", "(" or "?".
+            strSearchText = Regex.Escape(strSearchText.Replace(ControlChars.Quote, ""))
 
             ' Each "*" matches up to 40 non-whitespace characters and the pattern is anchored. For
             ' example, "CLK*" becomes "^CLK\S{0,40}$", which matches "CLK_A" but not "CLK A" or
             ' "XCLK".
-            strSearchText = "^" & strSearchText.Replace("*", "\S{0,40}") & "$"
+            strSearchText = "^" & strSearchText.Replace("\*", "\S{0,40}") & "$"
             NamePattern = New Regex(strSearchText)
 
 

@@ -36,18 +36,12 @@ Module Search
         resetDisplayFields(NetlistDataTable, False)
 
         For Each strSearchText In returned_ArrayList
-            ' Backslashes are escaped first so the backslashes added by the following replacements
-            ' are not doubled.
-            strSearchText = strSearchText.Replace("\", "\\")
-            strSearchText = strSearchText.Replace("+", "\+")
-            strSearchText = strSearchText.Replace("-", "\-")
-            strSearchText = strSearchText.Replace("#", "\#")
-            strSearchText = strSearchText.Replace("$", "\$")
-            strSearchText = strSearchText.Replace("""", "")
+            ' Every character but "*" is taken literally.
+            strSearchText = System.Text.RegularExpressions.Regex.Escape(strSearchText.Replace("""", ""))
 
             ' The match is anchored to the whole designator, and "*" matches up to 40 non-space
             ' characters, so "R*" matches "R12" but not "XR12".
-            strSearchText = "^" & strSearchText.Replace("*", "\S{0,40}") & "$"
+            strSearchText = "^" & strSearchText.Replace("\*", "\S{0,40}") & "$"
             Dim rxer As New System.Text.RegularExpressions.Regex(strSearchText)
             For intCurrentIndex = 0 To NetlistDataTable.Count - 1
                 currentNetlistItem = CType(NetlistDataTable(intCurrentIndex), NetlistItem)
@@ -192,16 +186,13 @@ Module Search
                     highlightData(NetlistDataTable, netHashReference.FirstIndex, netHashReference.LastIndex)
                 End If
             Else
-                strSearchText = strSearchText.Replace("\", "\\")
-                strSearchText = strSearchText.Replace("+", "\+")
-                strSearchText = strSearchText.Replace("-", "\-")
-                strSearchText = strSearchText.Replace("#", "\#")
-                strSearchText = strSearchText.Replace("$", "\$")
-                strSearchText = strSearchText.Replace("""", "")
+                ' Every character but "*" is taken literally, so bus names such as "D(0)" or
+                ' "A[1]" work.
+                strSearchText = System.Text.RegularExpressions.Regex.Escape(strSearchText.Replace("""", ""))
 
                 ' Unlike the component search, "*" here becomes ".*", so it has no length limit
                 ' and also matches spaces.
-                strSearchText = "^" & strSearchText.Replace("*", ".*") & "$"
+                strSearchText = "^" & strSearchText.Replace("\*", ".*") & "$"
                 Dim rxer As New System.Text.RegularExpressions.Regex(strSearchText)
                 For intCurrentIndex = 0 To NetlistDataTable.Count - 1
                     currentNetlistItem = CType(NetlistDataTable(intCurrentIndex), NetlistItem)

@@ -45,6 +45,7 @@ Public Class SearchTests
         Assert.Equal("R1.2 U1.2 U1.8 U2.5", Marked("mnuSearchNets", "NET_A DATA2"))
         Assert.Equal("R1.1 R2.1 U1.3 U1.6 U2.12", Marked("mnuSearchNets", "CLK*"))
         Assert.Equal("", Marked("mnuSearchNets", "CLK"))
+        Assert.Equal("", Marked("mnuSearchNets", "DATA(*"))
     End Sub
 
     <Fact>
