@@ -284,10 +284,11 @@ Module XNET
             tmpConnectedNets = FindConnectedNet(tmpstr2, hashSeriesRCNets, hashXNets)
             arrCons.Add(tmpstr2)
 
-            ' Extra spaces give empty tokens. They never match a listed net and are skipped.
+            ' Extra spaces give empty tokens. They never match a listed net and are skipped, and
+            ' so is the head net when parallel parts lead the chain back to it.
             tmpArr = tmpConnectedNets.Split(" ")
             For Each tmpstr In tmpArr
-                If arrNetNameList.Contains(tmpstr) Then
+                If arrNetNameList.Contains(tmpstr) And tmpstr <> tmpstr2 Then
                     arrNetNameList.Remove(tmpstr)           'Remove processed net from list
                     arrCons.Add(tmpstr)
                     ' This keeps last equal to Count - 1 after each removal.
@@ -376,8 +377,7 @@ Module XNET
 
             If arrCons.Count > 0 Then arrCons.Clear()
 
-            ' The head net is removed last. It is missing here only when its chain led back to it
-            ' and the loop above already took it.
+            ' The head net is removed last.
             If arrNetNameList.Contains(tmpstr2) Then
                 arrNetNameList.Remove(tmpstr2)
                 last -= 1
@@ -568,10 +568,11 @@ Module XNET
         Dim ffTable As DataTable = New DataTable("Filtered Properties")
         ffTable = dvPropTable.Table.Copy()
         Dim cols As DataColumnCollection = ffTable.Columns
-        For i = 1 To ffTable.Columns.Count
-            col = cols.Item(i)
-            col.ColumnName = arrTempColumnNames.Item(i - 1)
-            col.DataType = dvPropTable.Table.Columns.Item(arrTempColumnNames.Item(i - 1)).GetType
+        ' Each column moves, with its data, to its place after the net name column.
+        For i = 1 To ffTable.Columns.Count - 1
+            col = cols.Item(arrTempColumnNames.Item(i - 1))
+            col.SetOrdinal(i)
+            col.DataType = dvPropTable.Table.Columns.Item(arrTempColumnNames.Item(i - 1)).DataType
         Next
         Return ffTable
     End Function

@@ -53,8 +53,34 @@ Public Class PropertyTests
     End Sub
 
     <Fact>
+    Public Sub FindXNetsThroughParallelParts()
+        Dim editor As frmPropertyEditor = OpenTool("odd.net", "mnuPropertyEditor")
+        Assert.False(Dialogs.MessageShown(Sub() editor.btnFindXNets.PerformClick()))
+        Assert.Equal("PAR_A", Row("PAR_A")("_XNET_NAME"))
+        Assert.Equal("PAR_A", Row("PAR_B")("_XNET_NAME"))
+        editor.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CrapPutsTheXNetNameFirstAndSortsTheOtherColumns()
+        Dim Table As New DataTable
+        Table.Columns.Add("NET_NAME")
+        Table.Columns.Add("VOLTAGE")
+        Table.Columns.Add("_XNET_NAME")
+        Table.Columns.Add("ROUTE", GetType(Integer))
+        Table.Rows.Add("CLK_P", "3.3", "CLK", 7)
+        Dim Sorted As DataTable = XNET.Crap(New DataView(Table))
+        Assert.Equal(New String() {"NET_NAME", "_XNET_NAME", "ROUTE", "VOLTAGE"}, Sorted.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
+        Assert.Equal(New Object() {"CLK_P", "CLK", 7, "3.3"}, Sorted.Rows(0).ItemArray)
+        Assert.Equal(GetType(Integer), Sorted.Columns("ROUTE").DataType)
+    End Sub
+
+    <Fact>
     Public Sub NetAndPropertyListsMoveAndFilter()
         Dim editor As frmPropertyEditor = OpenTool("xnet.net", "mnuPropertyEditor")
+        editor.txtFilter.Text = "CLK(*"
+        editor.btnFilter.PerformClick()
+        Assert.Empty(editor.listNets.Items)
         editor.txtFilter.Text = "CLK*"
         editor.btnFilter.PerformClick()
         Assert.Equal(New Object() {"CLK_N", "CLK_P", "CLKB_N", "CLKB_P"}, editor.listNets.Items.Cast(Of Object).ToArray)
