@@ -348,9 +348,9 @@ Module NetLengthExplorer
     ''' </summary>
     Private Sub CalcDiffPairLengthMatch(ByRef NetProp As NetPropertyClass)
         Dim NetProperty As New NetPropertyID
-        ' The DiffPairSkew column is created only once. It needs etch lengths and a tolerance
-        ' property, and it starts at 0 in every row.
-        If Not NetProp.CustomProperties.Contains(NetProperty.DiffPairSkew) And NetProp.CustomProperties.Contains(NetProperty.EtchLength) And NetProp.PropertyTable.Contains(NetProperty.DiffPairTol) Then
+        ' The DiffPairSkew column is created only once. It needs etch lengths, a tolerance
+        ' property and diff pairs, and it starts at 0 in every row.
+        If Not NetProp.CustomProperties.Contains(NetProperty.DiffPairSkew) And NetProp.CustomProperties.Contains(NetProperty.EtchLength) And NetProp.PropertyTable.Contains(NetProperty.DiffPairTol) And NetProp.PropertyTable.Contains(NetProperty.DiffPair) Then
             NetProp.CustomProperties.Add(NetProperty.DiffPairSkew)
             NetProp.PropertyTable.Add(NetProperty.DiffPairSkew)
             NetProp.NonSelectedPropertyTable.Add(NetProperty.DiffPairSkew)
@@ -426,9 +426,12 @@ Module NetLengthExplorer
                             ' The difference is absolute, so order within the pair does not
                             ' matter: 1200 and 1185 give 15.
                             differenceLength = Math.Abs(drow1(NetProperty.EtchLength) - drow2(NetProperty.EtchLength))
-                            'Add the difference length to each net segment
-                            drow1(NetProperty.DiffPairSegmSkew) = differenceLength
-                            drow2(NetProperty.DiffPairSegmSkew) = differenceLength
+                            'Add the difference length to each net segment, when the table has
+                            'the segment skew column
+                            If IsSegmSkewAdded Then
+                                drow1(NetProperty.DiffPairSegmSkew) = differenceLength
+                                drow2(NetProperty.DiffPairSegmSkew) = differenceLength
+                            End If
 
                             'If tolerance data is available, then check if spec is met otherwise set error message
                             If IsLengthTolAdded Then
@@ -442,7 +445,7 @@ Module NetLengthExplorer
 
                                 'First take the Diff pair tolerance and convert it into integer, then check skew of segment 1
                                 tmpLengthTol = ConvertStrToInt(drow1(NetProperty.DiffPairTol))
-                                If differenceLength > tmpLengthTol Then
+                                If IsSegmSkewAdded And differenceLength > tmpLengthTol Then
                                     MaxLength = differenceLength - tmpLengthTol
                                     drow1.SetColumnError(NetProperty.DiffPairSegmSkew, "Segment Skew = Tol + " & MaxLength.ToString & ". ")
                                     ' RowError is replaced here, but the XNet checks below append
@@ -452,7 +455,7 @@ Module NetLengthExplorer
 
                                 'Then check skew of segment 2
                                 tmpLengthTol = ConvertStrToInt(drow2(NetProperty.DiffPairTol))
-                                If differenceLength > tmpLengthTol Then
+                                If IsSegmSkewAdded And differenceLength > tmpLengthTol Then
                                     MaxLength = differenceLength - tmpLengthTol
                                     drow2.SetColumnError(NetProperty.DiffPairSegmSkew, "Segment Skew = Tol + " & MaxLength.ToString & ". ")
                                     drow2.RowError = "NET segment does not meet " & NetProperty.DiffPairTol & " spec. "
@@ -561,7 +564,8 @@ Module NetLengthExplorer
                     FirstLengthComplete = True
                     ' The part before the first colon is the minimum, and later parts set the
                     ' maximum. "100mil:250mil" gives 100 to 250, ":250" gives 0 to 250, and "100:"
-                    ' gives 100 with no upper limit.
+                    ' or "100" gives 100 with no upper limit.
+                    maxlength = Integer.MaxValue
                     For Each str1 In strTotTolerance.Split(":")
                         'Remove all possible symbols and characters before or after digits
                         str1 = duplicateChars.Replace(str1, "")
@@ -582,9 +586,9 @@ Module NetLengthExplorer
                         End If
                     End If
 
-                    ' This clears errors already set on the row, including skew errors from
-                    ' CalcDiffPairLengthMatch, before the length check.
-                    drow.ClearErrors()
+                    ' Only this check's own error is cleared, so skew errors set by
+                    ' CalcDiffPairLengthMatch stay.
+                    drow.SetColumnError(NetProperty.EtchLength, "")
                     'If row has XNET_Name, then compare XNET length to TOT_tol length spec
                     If isXNET Then
                         netLength = drow(NetProperty.XNetEtchLength)

@@ -224,7 +224,8 @@ Module XNET
             bolHasEtchLength = False
         End If
         ' This reads the module-level NetProp, while etch length is read from the np argument.
-        If NetProp.PropertyTable.Contains(NetPropID.DiffPair) Then
+        ' Pair labels need their columns, which only the first run adds.
+        If NetProp.PropertyTable.Contains(NetPropID.DiffPair) And (NetProp.CustomProperties.Contains(NetPropID.XNetDiffPair) Or Not NetProp.CustomProperties.Contains(NetPropID.XNetName)) Then
             bolHasDiffPair = True
         Else
             bolHasDiffPair = False

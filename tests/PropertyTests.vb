@@ -3,10 +3,11 @@ Imports System.IO
 Public Class PropertyTests
 
     ''' <summary>
-    ''' Opens a netlist, then the Tools menu item given, and returns the form it shows.
+    ''' Opens a netlist (unless Nothing), then the Tools menu item given, and returns the form it
+    ''' shows.
     ''' </summary>
     Private Function OpenTool(ByVal netlist As String, ByVal item As String) As frmPropertyEditor
-        Dim main As frmMainMenu = OpenNetlist(netlist)
+        Dim main As frmMainMenu = If(netlist Is Nothing, Netlist_Organiser.My.MyProject.Forms.frmMainMenu, OpenNetlist(netlist))
         CType(main.mnuTools.DropDownItems(item), ToolStripMenuItem).PerformClick()
         Return CType(Application.OpenForms(Application.OpenForms.Count - 1), frmPropertyEditor)
     End Function
@@ -187,9 +188,34 @@ Public Class PropertyTests
         Assert.Equal("Segment Skew = Tol + 190. ", Row("CLK_P").GetColumnError("_DIFFP_SEGM_SKEW"))
         Assert.Equal("XNET Skew = Tol + 210. ", Row("CLKB_P").GetColumnError("_DIFFP_SKEW"))
         Assert.Equal("Net Tol +100", Row("NET_A").GetColumnError("_NET_ETCH_LENGTH"))
+        Assert.Equal("XNET Tol +1000 = 1500", Row("CLK_P").GetColumnError("_NET_ETCH_LENGTH"))
+        Assert.Equal("", Row("CLKB_N").GetColumnError("_NET_ETCH_LENGTH"))
         Assert.False(Row("NET_B").HasErrors)
 
         Assert.Equal(New String() {"CLK_N", "CLK_P", "CLKB_N", "CLKB_P", "NET_A"}, NetsWithErrors(editor))
+        editor.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReportExplorerWithATolerancePropertyButNoDiffPairs()
+        Dim editor As frmPropertyEditor = OpenTool("odd.net", "mnuReportExplorer")
+        Dialogs.Answer(DataFile("odd.rpt"), "Open")
+        editor.btnReadAllegroRpt.PerformClick()
+        Assert.Equal(630, Row("PAR_A")("_XNET_ETCH_LENGTH"))
+        editor.Close()
+
+        ' a pair added in the property editor, then the report read again
+        editor = OpenTool(Nothing, "mnuPropertyEditor")
+        Dialogs.Answer("differential_pair", "OK")
+        Dialogs.Answer(Nothing, "Yes")
+        editor.btnAddNewProp.PerformClick()
+        editor.Close()
+        Row("PAR_A")("DIFFERENTIAL_PAIR") = "P"
+        Row("PAR_B")("DIFFERENTIAL_PAIR") = "P"
+        editor = OpenTool(Nothing, "mnuReportExplorer")
+        Dialogs.Answer(DataFile("odd.rpt"), "Open")
+        editor.btnReadAllegroRpt.PerformClick()
+        Assert.Equal(0, Row("PAR_B")("_DIFFP_SKEW"))
         editor.Close()
     End Sub
 
