@@ -392,15 +392,16 @@ Module NetProperties
                            ByRef strFileToSave As Text.StringBuilder, _
                            ByVal boolSaveSuccess As Boolean _
                            )
-        Dim sw As StreamWriter
-
         CursorBusy(True)
-        ' False overwrites any existing file instead of appending to it.
-        sw = New StreamWriter(strFileName, False)
-
-        sw.Write(strFileToSave.ToString)
-        sw.Close()
-        sw = Nothing
+        Try
+            ' False overwrites any existing file instead of appending to it. Using closes the
+            ' file even when writing fails.
+            Using sw As New StreamWriter(strFileName, False)
+                sw.Write(strFileToSave.ToString)
+            End Using
+        Catch ex As System.Exception
+            MsgBox("File could not be saved." & Environment.NewLine & Environment.NewLine & "Exception: " & ex.Message)
+        End Try
         CursorBusy(False)
 
     End Sub
@@ -665,9 +666,8 @@ Module NetProperties
                 strLine = CType(objReader.ReadLine(), String).ToString
                 intColCount = 0
                 intRowCount += 1
-                ' Splits on every comma, so a quoted field that contains a comma becomes several
-                ' pieces.
-                For Each strItem In strLine.Split(","c)
+                ' Splits on the commas outside quotes, so a quoted field keeps its commas.
+                For Each strItem In Regex.Split(strLine, ",(?=(?:[^""]*""[^""]*"")*[^""]*$)")
                     intColCount += 1
                     ' A blank first column marks the conversion invalid and reports the 1-based
                     ' line number. Reading continues, so each blank line raises its own message.

@@ -141,6 +141,10 @@ Public Class PropertyTests
         Assert.Contains("""CLK_P""  ""20""", Text)
         Assert.Contains("""GND""  """"", Text)
         Assert.Contains(".lbl_VOLTAGE", Text)
+
+        ' a file in a missing folder cannot be written: a message says so
+        Dialogs.Answer(Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString, "x.swp"), "Save")
+        Assert.True(Dialogs.MessageShown(Sub() editor.btnSaveAllProperties.PerformClick()))
         editor.Close()
     End Sub
 
@@ -246,7 +250,7 @@ Public Class PropertyTests
         Dialogs.Answer(name, "Save")
         main.mnuConvertCSV.PerformClick()
         Assert.Equal("""NET_NAME""   ""VOLTAGE""   " & Environment.NewLine & """VCC""   ""3.3""   " & Environment.NewLine & _
-                     """GND""   ""0""   " & Environment.NewLine, File.ReadAllText(name))
+                     """GND""   ""0""   " & Environment.NewLine & """VDD""   ""1,8""   " & Environment.NewLine, File.ReadAllText(name))
         File.Delete(name)
     End Sub
 
