@@ -1093,8 +1093,8 @@ Module DifferenceNDisplay
                         PartName = NetlistItem.RefDes
                         PinNumber = NetlistItem.PinNumber
                         ' The lookup runs RefDes to component name, component to its part table,
-                        ' then pin number to PinItem. If the component or its part table is not
-                        ' found, the description and direction both stay blank.
+                        ' then pin number to PinItem. If the component, its part table or the pin
+                        ' is not found, the description and direction both stay blank.
                         If hshTranslateRefDesToComp.ContainsKey(PartName) Then
                             CompName = CStr(hshTranslateRefDesToComp(PartName))
                             If hshAllPartsTables.ContainsKey(CompName) Then
@@ -1103,19 +1103,19 @@ Module DifferenceNDisplay
                                     PinItem = CType(PartPinHashTable.PartDataHashTable(PinNumber), PinItem)
                                     PinDescription = PinItem.PinName
                                     PinDirectionValue = PinItem.PinDirection
+                                    Select Case PinDirectionValue
+                                        Case PinDirection.Bidirectional
+                                            PinDirectionText = "Bidirectional"
+                                        Case PinDirection.Input
+                                            PinDirectionText = "Input"
+                                        Case PinDirection.Output
+                                            PinDirectionText = "Output"
+                                        Case PinDirection.Power
+                                            PinDirectionText = "Power"
+                                        Case PinDirection.Passive
+                                            PinDirectionText = "Passive"
+                                    End Select
                                 End If
-                                Select Case PinDirectionValue
-                                    Case PinDirection.Bidirectional
-                                        PinDirectionText = "Bidirectional"
-                                    Case PinDirection.Input
-                                        PinDirectionText = "Input"
-                                    Case PinDirection.Output
-                                        PinDirectionText = "Output"
-                                    Case PinDirection.Power
-                                        PinDirectionText = "Power"
-                                    Case PinDirection.Passive
-                                        PinDirectionText = "Passive"
-                                End Select
                             End If
                         End If
 

@@ -218,12 +218,11 @@ Partial Public Class frmPropertyEditor
                         .Width = CInt(g.MeasureString("12345678901234567", hdrFont).Width)
                     End If
                 End With
+                ' The grid keeps using the styles, so they are not disposed here.
                 TabSty.GridColumnStyles.Add(ColSty)
-                ColSty.Dispose()
             Next
             dgDisplay.TableStyles.Add(TabSty)
             g.Dispose()
-            TabSty.Dispose()
         End If
     End Sub
 
