@@ -569,11 +569,10 @@ Module XNET
         Dim ffTable As DataTable = New DataTable("Filtered Properties")
         ffTable = dvPropTable.Table.Copy()
         Dim cols As DataColumnCollection = ffTable.Columns
-        ' Each column moves, with its data, to its place after the net name column.
+        ' Each column moves, with its data and type, to its place after the net name column.
         For i = 1 To ffTable.Columns.Count - 1
             col = cols.Item(arrTempColumnNames.Item(i - 1))
             col.SetOrdinal(i)
-            col.DataType = dvPropTable.Table.Columns.Item(arrTempColumnNames.Item(i - 1)).DataType
         Next
         Return ffTable
     End Function
