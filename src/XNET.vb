@@ -13,7 +13,6 @@ Module XNET
     ''' </summary>
     Public Sub FindXNets(ByRef NetHash As Hashtable, ByRef np As NetPropertyClass, ByRef NetPinData As ArrayList)
         Dim Netname, compname As String
-        Dim RorC As String
         Dim otherRorC1 As String
         Dim otherRorC2 As String
         Dim pinIndex As Integer      'Index into NetPinData
@@ -541,12 +540,9 @@ Module XNET
             End Set
         End Property
     End Structure
-    Public Function Crap(ByRef dvPropTable As System.Data.DataView)
-        Dim col As DataColumn = New DataColumn()
-        Dim arrColumnNames As ArrayList = New ArrayList()
-        Dim strColumnName As String
+    Public Function CopyWithSortedColumns(ByRef dvPropTable As System.Data.DataView)
+        Dim col As DataColumn
         Dim arrTempColumnNames As ArrayList = New ArrayList()
-        Dim arrSortedColumnNames As ArrayList = New ArrayList()
 
         Dim NetPropID As New NetPropertyID()
 
@@ -566,15 +562,14 @@ Module XNET
         End If
         Dim i As Integer
 
-        Dim ffTable As DataTable = New DataTable("Filtered Properties")
-        ffTable = dvPropTable.Table.Copy()
-        Dim cols As DataColumnCollection = ffTable.Columns
+        Dim SortedTable As DataTable = dvPropTable.Table.Copy()
+        Dim cols As DataColumnCollection = SortedTable.Columns
         ' Each column moves, with its data and type, to its place after the net name column.
-        For i = 1 To ffTable.Columns.Count - 1
+        For i = 1 To SortedTable.Columns.Count - 1
             col = cols.Item(arrTempColumnNames.Item(i - 1))
             col.SetOrdinal(i)
         Next
-        Return ffTable
+        Return SortedTable
     End Function
 
 End Module

@@ -63,14 +63,14 @@ Public Class PropertyTests
     End Sub
 
     <Fact>
-    Public Sub CrapPutsTheXNetNameFirstAndSortsTheOtherColumns()
+    Public Sub CopyWithSortedColumnsPutsTheXNetNameFirstAndSortsTheOthers()
         Dim Table As New DataTable
         Table.Columns.Add("NET_NAME")
         Table.Columns.Add("VOLTAGE")
         Table.Columns.Add("_XNET_NAME")
         Table.Columns.Add("ROUTE", GetType(Integer))
         Table.Rows.Add("CLK_P", "3.3", "CLK", 7)
-        Dim Sorted As DataTable = XNET.Crap(New DataView(Table))
+        Dim Sorted As DataTable = XNET.CopyWithSortedColumns(New DataView(Table))
         Assert.Equal(New String() {"NET_NAME", "_XNET_NAME", "ROUTE", "VOLTAGE"}, Sorted.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
         Assert.Equal(New Object() {"CLK_P", "CLK", 7, "3.3"}, Sorted.Rows(0).ItemArray)
         Assert.Equal(GetType(Integer), Sorted.Columns("ROUTE").DataType)
