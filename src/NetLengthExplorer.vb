@@ -20,9 +20,9 @@ Module NetLengthExplorer
         With NetProp
             Dim strFileName As String
             Dim SelectOk As Boolean = True
-            Dim intRowCount As Integer
+            Dim intColumnCount As Integer
             Dim fInput As StreamReader
-            Dim CSVFormatted As Boolean
+            Dim ExclamationSeparated As Boolean
             Dim FileExt As structFileExt
             'Open and read the report file
             FileExt.FileType = structFileExt.eType.RPT
@@ -33,16 +33,14 @@ Module NetLengthExplorer
                 Dim strTempString As String
                 Dim strInputData As String = ""
                 Dim strOldString As String = ""
-                Dim strFileVariableData, strFileCPValueList As String
+                Dim strNetName As String
 
-                Dim arrInputData As New ArrayList
+                Dim arrColumnNames As New ArrayList
                 Dim tmpCPValue As New ArrayList
                 Dim tmpSeparator As Char = ","
                 Dim tmpNamesColumn As Integer = 0
                 Dim j As Integer
-                Dim nameStartRow As Integer
-                Dim CustomProperty As Boolean
-                Dim intTmp As Integer
+                Dim lastColumn As Integer
 
 
                 Dim CPFound As Boolean = False
@@ -58,14 +56,14 @@ Module NetLengthExplorer
                     'Scan beginning of file to check for CP names
                     Do While (Not fInput.Peek() = -1) And (Not CPFound)
                         ' The scan stops at the first header line. If none is found the whole file
-                        ' is used up here, nameStartRow becomes -1 and no values are read.
+                        ' is used up here, lastColumn becomes -1 and no values are read.
                         strInputData = fInput.ReadLine().ToString()
-                        ' Reset for every line so that, once the header is found, intRowCount
+                        ' Reset for every line so that, once the header is found, intColumnCount
                         ' holds that header's column count.
-                        intRowCount = 0
+                        intColumnCount = 0
                         If strInputData.StartsWith("Net Name") Then
                             CPFound = True
-                            CSVFormatted = False
+                            ExclamationSeparated = False
                             tmpSeparator = ","
                             tmpNamesColumn = 0
                             ' In this form the net name is always column 0, and every field counts
@@ -73,17 +71,17 @@ Module NetLengthExplorer
                             Dim strCustomProperties() As String = strInputData.Split(tmpSeparator)
                             For Each strTempString In strCustomProperties
 
-                                arrInputData.Add(strTempString)
+                                arrColumnNames.Add(strTempString)
                                 ' Matching is by prefix and ignores case, so a header such as
                                 ' "Etch Length (mils)" still matches.
                                 If strTempString.ToUpper.StartsWith("ETCH LENGTH") Then NetProp.CustomProperties.Add(NetProperty.EtchLength)
                                 If strTempString.ToUpper.StartsWith("MANHATTAN LENGTH") Then NetProp.CustomProperties.Add(NetProperty.ManHattanLength)
-                                intRowCount += 1
+                                intColumnCount += 1
                             Next
 
                         ElseIf strInputData.StartsWith("A!") Then
                             CPFound = True
-                            CSVFormatted = True
+                            ExclamationSeparated = True
                             tmpSeparator = "!"
                             ' The leading "A!" is dropped so column indices line up with data
                             ' lines once their "S" field is removed.
@@ -93,12 +91,12 @@ Module NetLengthExplorer
                                 ' Empty header fields are not counted, so a trailing "!" adds no
                                 ' column.
                                 If strTempString <> "" Then
-                                    arrInputData.Add(strTempString.Trim)
+                                    arrColumnNames.Add(strTempString.Trim)
 
                                     ' The untrimmed field is matched here, while the trimmed value
                                     ' is what gets stored and compared later.
                                     If strTempString = "NET_NAME" Then
-                                        tmpNamesColumn = intRowCount
+                                        tmpNamesColumn = intColumnCount
                                     ElseIf strTempString = "NET_ETCH_LENGTH" Then
                                         NetProp.CustomProperties.Add(NetProperty.EtchLength)
 
@@ -109,7 +107,7 @@ Module NetLengthExplorer
                                         NetProp.CustomProperties.Add(NetProperty.ViaCount)
 
                                     End If
-                                    intRowCount += 1
+                                    intColumnCount += 1
                                 End If
                             Next
                         End If
@@ -125,7 +123,7 @@ Module NetLengthExplorer
                     End If
                     ' This is the index of the last header column. For a four column header the
                     ' value loop runs j = 0 to 3.
-                    nameStartRow = intRowCount - 1
+                    lastColumn = intColumnCount - 1
 
                     ' Input the CP values to the hashtable
                     Do While (Not fInput.Peek() = -1)
@@ -140,28 +138,28 @@ Module NetLengthExplorer
                             For Each strTempString In tmpstrCPValues
                                 tmpCPValue.Add(strTempString)
                             Next
-                            If CSVFormatted = False Then
+                            If ExclamationSeparated = False Then
                                 ' Take the net name from the names column
-                                strFileVariableData = tmpCPValue(tmpNamesColumn)
+                                strNetName = tmpCPValue(tmpNamesColumn)
                                 ' Adds the CP values of the known columns
-                                For j = 0 To nameStartRow
+                                For j = 0 To lastColumn
                                     ' The header text, not CustomProperties, decides which column
                                     ' feeds which field.
-                                    If arrInputData(j).ToUpper.StartsWith("ETCH LENGTH") Then
+                                    If arrColumnNames(j).ToUpper.StartsWith("ETCH LENGTH") Then
                                         ' Nets missing from NetListHashTable are ignored, so a
                                         ' report cannot add new nets.
-                                        If NetListHash.NetListHashTable.ContainsKey(strFileVariableData) Then
-                                            NetlistRef = NetListHash.NetListHashTable(strFileVariableData)
+                                        If NetListHash.NetListHashTable.ContainsKey(strNetName) Then
+                                            NetlistRef = NetListHash.NetListHashTable(strNetName)
                                             NetlistRef.NetEtchLength = tmpCPValue(j)
                                             ' Written back under the same key so the change is
                                             ' kept even if NetlistReference is a value type.
-                                            NetListHash.NetListHashTable.Item(strFileVariableData) = NetlistRef
+                                            NetListHash.NetListHashTable.Item(strNetName) = NetlistRef
                                         End If
-                                    ElseIf arrInputData(j).ToUpper.StartsWith("MANHATTAN LENGTH") Then
-                                        If NetListHash.NetListHashTable.ContainsKey(strFileVariableData) Then
-                                            NetlistRef = NetListHash.NetListHashTable(strFileVariableData)
+                                    ElseIf arrColumnNames(j).ToUpper.StartsWith("MANHATTAN LENGTH") Then
+                                        If NetListHash.NetListHashTable.ContainsKey(strNetName) Then
+                                            NetlistRef = NetListHash.NetListHashTable(strNetName)
                                             NetlistRef.NetManhattanLength = tmpCPValue(j)
-                                            NetListHash.NetListHashTable.Item(strFileVariableData) = NetlistRef
+                                            NetListHash.NetListHashTable.Item(strNetName) = NetlistRef
                                         End If
                                     End If
 
@@ -173,27 +171,27 @@ Module NetLengthExplorer
                                 If tmpCPValue(0) = "S" Then
                                     tmpCPValue.RemoveAt(0)
                                     ' Take the net name from the names column
-                                    strFileVariableData = tmpCPValue(tmpNamesColumn)
+                                    strNetName = tmpCPValue(tmpNamesColumn)
                                     ' Adds the CP values of the known columns
-                                    For j = 0 To nameStartRow
-                                        If arrInputData(j) = "NET_ETCH_LENGTH" Then
-                                            If NetListHash.NetListHashTable.ContainsKey(strFileVariableData) Then
-                                                NetlistRef = NetListHash.NetListHashTable(strFileVariableData)
+                                    For j = 0 To lastColumn
+                                        If arrColumnNames(j) = "NET_ETCH_LENGTH" Then
+                                            If NetListHash.NetListHashTable.ContainsKey(strNetName) Then
+                                                NetlistRef = NetListHash.NetListHashTable(strNetName)
                                                 NetlistRef.NetEtchLength = tmpCPValue(j)
-                                                NetListHash.NetListHashTable.Item(strFileVariableData) = NetlistRef
+                                                NetListHash.NetListHashTable.Item(strNetName) = NetlistRef
                                             End If
 
-                                        ElseIf arrInputData(j) = "NET_MANHATTAN_LENGTH" Then
-                                            If NetListHash.NetListHashTable.ContainsKey(strFileVariableData) Then
-                                                NetlistRef = NetListHash.NetListHashTable(strFileVariableData)
+                                        ElseIf arrColumnNames(j) = "NET_MANHATTAN_LENGTH" Then
+                                            If NetListHash.NetListHashTable.ContainsKey(strNetName) Then
+                                                NetlistRef = NetListHash.NetListHashTable(strNetName)
                                                 NetlistRef.NetManhattanLength = tmpCPValue(j)
-                                                NetListHash.NetListHashTable.Item(strFileVariableData) = NetlistRef
+                                                NetListHash.NetListHashTable.Item(strNetName) = NetlistRef
                                             End If
-                                        ElseIf arrInputData(j) = "NET_VIA_COUNT" Then
-                                            If NetListHash.NetListHashTable.ContainsKey(strFileVariableData) Then
-                                                NetlistRef = NetListHash.NetListHashTable(strFileVariableData)
+                                        ElseIf arrColumnNames(j) = "NET_VIA_COUNT" Then
+                                            If NetListHash.NetListHashTable.ContainsKey(strNetName) Then
+                                                NetlistRef = NetListHash.NetListHashTable(strNetName)
                                                 NetlistRef.NoOfVias = tmpCPValue(j)
-                                                NetListHash.NetListHashTable.Item(strFileVariableData) = NetlistRef
+                                                NetListHash.NetListHashTable.Item(strNetName) = NetlistRef
                                             End If
                                         End If
 
@@ -228,8 +226,8 @@ Module NetLengthExplorer
                 End If
                 CursorBusy(False)
                 NetProperty = Nothing
-                arrInputData.Clear()
-                arrInputData = Nothing
+                arrColumnNames.Clear()
+                arrColumnNames = Nothing
                 tmpCPValue.Clear()
                 tmpCPValue = Nothing
             End If
@@ -247,16 +245,14 @@ Module NetLengthExplorer
                 Dim CPValue As Integer
                 Dim NetProperty As New NetPropertyID
                 Dim IsEtchLengthAdded As Boolean = False
-                Dim NetListRef As NetlistReference
-                Dim tmpPropertyName, selCase As String
+                Dim tmpPropertyName As String
                 Dim drview As DataRow
 
                 .UpdateMasterTable()
                 .dvFilteredPropertiesTable.Table.AcceptChanges()
 
                 'First Check if CPs already exists in table, if not add them
-                For Each strCP As String In .CustomProperties
-                    CPname = strCP
+                For Each CPname In .CustomProperties
                     ' A new property becomes an Int32 column and is added to both name lists.
                     ' Existing columns keep their type.
                     If Not (.PropertyTable.Contains(CPname)) Then
@@ -281,8 +277,7 @@ Module NetLengthExplorer
 
                         'Now find the given CP value on that key in the variable table and add it to the list.
                         For Each tmpPropertyName In .CustomProperties
-                            selCase = tmpPropertyName
-                            Select Case selCase
+                            Select Case tmpPropertyName
                                 Case NetProperty.EtchLength
                                     ' CPValue is an Integer, so fractional values are rounded
                                     ' before they reach the row.
@@ -363,13 +358,13 @@ Module NetLengthExplorer
         End If
         With NetProp
             If .CustomProperties.Contains(NetProperty.DiffPairSkew) And (.dvPropertiesTable.Count > 0) Then
-                Dim NetName1, NetName2, XNetName1, XNetName2 As String
+                Dim NetName1, NetName2, XNetName1 As String
                 Dim i, j, tmpLengthTol, MaxLength, differenceLength As Integer
                 Dim drow1, drow2 As DataRow
                 Dim drowarray() As DataRow
                 Dim tmpDRow As DataRow
                 Dim trows() As DataRow
-                Dim tmpsCheckDiffpair As Boolean
+                Dim CheckXNetSkew As Boolean
                 Dim IsLengthTolAdded, IsSegmSkewAdded, IsXNETSet As Boolean
 
                 If .PropertyTable.Contains(NetProperty.DiffPairTol) Then
@@ -399,7 +394,6 @@ Module NetLengthExplorer
                     drowarray = .dvPropertiesTable.Table.Select(NetProperty.DiffPair & " <> ''", NetProperty.DiffPair)
                 End If
 
-                Dim NetLength As String
                 'Check each diff pair name against the previous one, if they are the same, calculate their difference in length, add it to both net rows
                 'Then check if the tolerance is exceeded, if so set an error message.
                 i = 0
@@ -435,11 +429,11 @@ Module NetLengthExplorer
 
                             'If tolerance data is available, then check if spec is met otherwise set error message
                             If IsLengthTolAdded Then
-                                tmpsCheckDiffpair = False
+                                CheckXNetSkew = False
                                 'Check if row has XNET name, if so then also check total XNET skew
                                 If IsXNETSet Then
                                     If drow1(NetProperty.XNetName) <> "" And drow2(NetProperty.XNetName) <> "" Then
-                                        tmpsCheckDiffpair = True
+                                        CheckXNetSkew = True
                                     End If
                                 End If
 
@@ -462,7 +456,7 @@ Module NetLengthExplorer
                                 End If
 
                                 'Next check the total XNET skew
-                                If tmpsCheckDiffpair Then
+                                If CheckXNetSkew Then
                                     ' The XNet total is compared only on rows whose net name
                                     ' equals their XNet name. From here on differenceLength holds
                                     ' the XNet skew.
@@ -545,7 +539,7 @@ Module NetLengthExplorer
         With NetProp
             If .PropertyTable.Contains(NetProperty.TotalEtchLength) And .PropertyTable.Contains(NetProperty.EtchLength) And .dvPropertiesTable.Count > 0 Then
                 ' Keeps only digits and dots, so units and signs are dropped: "-5" becomes 5.
-                Dim duplicateChars As New System.Text.RegularExpressions.Regex("[^\d\.]")
+                Dim nonDigitChars As New System.Text.RegularExpressions.Regex("[^\d\.]")
                 Dim str1, strTotTolerance As String
                 Dim maxlength As Integer
                 Dim minLength, netLength As Integer
@@ -568,7 +562,7 @@ Module NetLengthExplorer
                     maxlength = Integer.MaxValue
                     For Each str1 In strTotTolerance.Split(":")
                         'Remove all possible symbols and characters before or after digits
-                        str1 = duplicateChars.Replace(str1, "")
+                        str1 = nonDigitChars.Replace(str1, "")
                         If FirstLengthComplete Then
                             ' String to Integer conversion rounds, so "99.6" becomes 100.
                             If str1 = "" Then minLength = 0 Else minLength = str1
@@ -614,7 +608,7 @@ Module NetLengthExplorer
 
 
                 Next
-                duplicateChars = Nothing
+                nonDigitChars = Nothing
             End If
 
         End With
@@ -671,8 +665,8 @@ Module NetLengthExplorer
     ''' </summary>
     Function ConvertStrToInt(ByVal strInput As String) As Integer
         'Remove all possible symbols and characters before or after digits
-        Dim duplicateChars As New System.Text.RegularExpressions.Regex("[^\d\.]")
-        strInput = duplicateChars.Replace(strInput, "")
+        Dim nonDigitChars As New System.Text.RegularExpressions.Regex("[^\d\.]")
+        strInput = nonDigitChars.Replace(strInput, "")
         Dim outInteger As Integer
         If strInput = "" Then
             outInteger = 0
