@@ -115,7 +115,6 @@ Module NetProperties
         NetProperties.PropertyTable.Sort()
         NetProperties.NonSelectedPropertyTable.Sort()
 
-        PropertyTable = New DataTable("Properties")
         PropertyTable = CType(CreatePropDisplayTable(NetProperties.NetPropertyHashTable, _
                           NetProperties.NetTable, _
                           NetProperties.PropertyTable), DataTable)
@@ -163,7 +162,6 @@ Module NetProperties
             ' Every property cell gets "" rather than staying null, so the later "<> """ tests and
             ' string conversions work on every cell.
             If NetPropTable.ContainsKey(strNet) Then
-                NetPropRow = New Hashtable()
                 NetPropRow = CType(NetPropTable.Item(strNet), Hashtable)
                 For Each strProperty In PropsInDesign
                     If NetPropRow.ContainsKey(strProperty) Then
@@ -196,10 +194,9 @@ Module NetProperties
     ''' </summary>
     Public Function CreateFiltPropDisTable(ByRef dvPropTable As DataView, _
                                            ByRef NonSelectedProperties As ArrayList)
-        Dim FilteredTable As New DataTable("Filtered Properties")
+        Dim FilteredTable As DataTable = dvPropTable.Table.Copy
         Dim strColumn As String
 
-        FilteredTable = dvPropTable.Table.Copy
 
         For Each strColumn In NonSelectedProperties
             If FilteredTable.Columns.Contains(strColumn) Then
@@ -336,7 +333,7 @@ Module NetProperties
 #Region "File Browse"
     Public Sub FileBrowseOpen(ByRef strFileName As String, _
                           ByVal FileFilter As structFileExt, _
-                          ByRef boolValidFile As String, _
+                          ByRef boolValidFile As Boolean, _
                           ByRef boolChkExtension As Boolean _
                           )
         Dim OpenFileName As New OpenFileDialog
@@ -350,16 +347,14 @@ Module NetProperties
             .ValidateNames = True
         End With
 
-        ' boolValidFile is a String holding "True" or "False". The If below, and callers that pass
-        ' a Boolean, rely on VB converting that text.
-        boolValidFile = CType(OpenFileName.ShowDialog = DialogResult.OK, String)
+        boolValidFile = OpenFileName.ShowDialog = DialogResult.OK
 
         If boolValidFile Then
             strFileName = OpenFileName.FileName
             ' The name is upper-cased before EndsWith, so the test matches only when Extension is
             ' upper case. An Extension of ".*" accepts any file.
             If boolChkExtension And (Not strFileName.ToUpper.EndsWith(CType(FileFilter.Extension, String))) And (Not FileFilter.Extension = ".*") Then
-                boolValidFile = CType(False, String)
+                boolValidFile = False
                 MsgBox("The file must have the correct Extension")
             End If
         End If
@@ -382,7 +377,7 @@ Module NetProperties
             .Title = "Save " & FileFilter.Title & " File"
         End With
 
-        boolValidFile = CType(SaveOpenFileName.ShowDialog = DialogResult.OK, Boolean)
+        boolValidFile = SaveOpenFileName.ShowDialog = DialogResult.OK
         strOutputFileName = SaveOpenFileName.FileName
         SaveOpenFileName.Dispose()
     End Sub
@@ -473,7 +468,7 @@ Module NetProperties
         Dim strNameArray As New ArrayList
         Dim strNetArray As New ArrayList
         Dim strPropName, strNetName As String
-        Dim chrQuote As Char = Convert.ToChar(CType(34, Integer))
+        Dim chrQuote As Char = ControlChars.Quote
 
         For Each NetProp In PropertyHashTable
             strNameArray.Add(NetProp.Key)
@@ -614,7 +609,7 @@ Module NetProperties
 #Region "CONVERT PROPERTY FILES"
     Public Sub ConvertCSVtoUPD()
         Dim strNewFile As New Text.StringBuilder("", 5000)
-        Dim strCVSFileName, strUPDFileName As String
+        Dim strCSVFileName, strUPDFileName As String
         Dim FileFilter As New structFileExt
         Dim boolValidFile As Boolean = True
         Dim boolChkExtension As Boolean = True
@@ -623,10 +618,10 @@ Module NetProperties
             .FileType = structFileExt.eType.CSV
         End With
 
-        FileBrowseOpen(strCVSFileName, FileFilter, boolValidFile, boolChkExtension)
+        FileBrowseOpen(strCSVFileName, FileFilter, boolValidFile, boolChkExtension)
 
         If boolValidFile Then
-            ReadCVSAndConvert(strCVSFileName, strNewFile, boolValidFile)
+            ReadCSVAndConvert(strCSVFileName, strNewFile, boolValidFile)
         End If
 
         If boolValidFile Then
@@ -635,7 +630,7 @@ Module NetProperties
             End With
             ' Drops the last four characters of the name. For example, "C:\work\nets.csv" gives
             ' "C:\work\nets" plus the UPD extension in lower case.
-            strUPDFileName = CType(strCVSFileName.Substring(0, strCVSFileName.Length - 4) & FileFilter.Extension.ToLower, String)
+            strUPDFileName = CType(strCSVFileName.Substring(0, strCSVFileName.Length - 4) & FileFilter.Extension.ToLower, String)
             FileBrowseSaveAs(strUPDFileName, FileFilter, boolValidFile)
         End If
 
@@ -644,7 +639,7 @@ Module NetProperties
         End If
 
     End Sub
-    Private Sub ReadCVSAndConvert(ByRef strCVSFileName As String, _
+    Private Sub ReadCSVAndConvert(ByRef strCSVFileName As String, _
                                   ByRef strNewFile As Text.StringBuilder, _
                                   ByRef boolValidConvert As Boolean _
                                   )
@@ -654,16 +649,16 @@ Module NetProperties
         Dim objReader As StreamReader
         Dim strLine As String = ""
         Dim strItem As String
-        Dim chrQuote As Char = Convert.ToChar(CType(34, Integer))
+        Dim chrQuote As Char = ControlChars.Quote
         Dim intColCount, intRowCount As Integer
 
         intRowCount = 0
         CursorBusy(True)
 
         Try
-            objReader = New StreamReader(File.OpenRead(strCVSFileName))
+            objReader = New StreamReader(File.OpenRead(strCSVFileName))
             Do While objReader.Peek() <> -1
-                strLine = CType(objReader.ReadLine(), String).ToString
+                strLine = objReader.ReadLine()
                 intColCount = 0
                 intRowCount += 1
                 ' Splits on the commas outside quotes, so a quoted field keeps its commas.
