@@ -24,9 +24,8 @@ Module Search
     Public Sub SearchForComponent(ByVal strSearchText As String, ByRef NetlistDataTable As ArrayList, ByVal NetHashTable As NetlistHashTableClass, ByVal boolWithConnections As Boolean)
         Dim intCurrentIndex As Integer
         Dim currentNetlistItem As NetlistItem
-        Dim tstString As String
         Dim strNetName As String
-        Dim returned_ArrayList As New ArrayList
+        Dim returned_ArrayList As ArrayList
 
         currentNetlistItem = New NetlistItem
         returned_ArrayList = EnhancedSplit(strSearchText, (" " & Environment.NewLine).ToCharArray)
@@ -48,10 +47,9 @@ Module Search
                 strNetName = currentNetlistItem.CompLetters & currentNetlistItem.CompNum.ToString
                 If rxer.IsMatch(strNetName) Then
                     If boolWithConnections Then
-                        tstString = currentNetlistItem.NetName
                         ' Highlights every row of the net this pin sits on, not just this pin; a
                         ' component with several pins highlights each of its nets.
-                        highlightSingleNet(NetlistDataTable, NetHashTable, tstString)
+                        highlightSingleNet(NetlistDataTable, NetHashTable, currentNetlistItem.NetName)
                     Else
                         currentNetlistItem.DisplayField = True
                         ' Stored back into the list because, if NetlistItem is a structure, the
@@ -111,7 +109,7 @@ Module Search
         Dim currentNetlistItem As NetlistItem
         currentNetlistItem = New NetlistItem
         Dim strCurrentNetName As String
-        Dim boolStringNotMatched As Object = False
+        Dim boolStringNotMatched As Boolean = False
         Dim intLineCount As Integer = 0
         Dim intFirstIndex As Integer = 0
         ' Starting at -1 makes the first flush loop run zero times before any net has been read.
@@ -167,7 +165,7 @@ Module Search
 
     Public Sub SearchForNets(ByVal strSearchText As String, ByRef NetlistDataTable As ArrayList, ByVal NetHashTable As NetlistHashTableClass)
         Dim intCurrentIndex As Integer
-        Dim returned_ArrayList As New ArrayList
+        Dim returned_ArrayList As ArrayList
         Dim currentNetlistItem As NetlistItem
         Dim netHashReference As NetlistReference
 
@@ -196,10 +194,7 @@ Module Search
                 Dim rxer As New System.Text.RegularExpressions.Regex(strSearchText)
                 For intCurrentIndex = 0 To NetlistDataTable.Count - 1
                     currentNetlistItem = CType(NetlistDataTable(intCurrentIndex), NetlistItem)
-                    ' The pattern is already compiled, so the variable can be reused for the net
-                    ' name.
-                    strSearchText = currentNetlistItem.NetName
-                    If rxer.IsMatch(strSearchText) Then
+                    If rxer.IsMatch(currentNetlistItem.NetName) Then
                         currentNetlistItem.DisplayField = True
                         NetlistDataTable(intCurrentIndex) = currentNetlistItem
                     End If
@@ -218,12 +213,10 @@ Module Search
 
     Private Sub highlightData(ByRef NetlistDataTable As ArrayList, ByVal intFirstIndex As Integer, ByVal intLastIndex As Integer)
         Dim intCount As Integer
-        Dim intListSize As Integer
         Dim currentNetlistItem As NetlistItem
 
         currentNetlistItem = New NetlistItem
 
-        intListSize = NetlistDataTable.Count
         ' A range outside the list is skipped without highlighting anything.
         If intFirstIndex > -1 And intLastIndex < NetlistDataTable.Count Then
             For intCount = intFirstIndex To intLastIndex
