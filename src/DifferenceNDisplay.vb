@@ -19,8 +19,8 @@ Module DifferenceNDisplay
         Dim NetlistDiffItem As NetlistDiffItem
         Dim FirstNetName As String
         Dim SecondNetName As String
-        Dim SingleQuote As Char = CChar("'")
-        Dim DoubleQuote As Char = CChar("""")
+        Dim SingleQuote As Char = "'"c
+        Dim DoubleQuote As Char = ControlChars.Quote
 
         'Create the a netlist differences database, stored in an array list, sorted firstly in ascending order
         'by Component Pin name and then by Net name
@@ -880,7 +880,6 @@ Module DifferenceNDisplay
         Dim intMaxPinNameLen As Integer = 6
         Dim intMaxNetNameLen As Integer = 6
         Dim intMaxPinDescriptionLen As Integer = 14
-        Dim PinDescriptionWidth As Integer
         Dim OK As Boolean = True
         Dim PinCount As Integer = 0
         Dim NewLine As Boolean = False
@@ -890,7 +889,6 @@ Module DifferenceNDisplay
         Dim FirstIndex As Integer
         Dim LastIndex As Integer
         Dim PartPinHashTable As PartDataHashTableClass
-        Dim CompPinHashTable As Hashtable
         Dim PinItem As PinItem
         Dim PinDirectionValue As PinDirection = PinDirection.Passive
         Dim ListOfPartPins As New ArrayList
@@ -1283,7 +1281,6 @@ Module DifferenceNDisplay
         'This procedure finds the maximum string width in all of the fields within the netlists partdatatable.
 
         Dim StringLen As Integer
-        Dim PinIndex As Integer
 
         Dim PartPinHashTable As PartDataHashTableClass
         Dim ThePartPinHashTable As Hashtable

@@ -693,8 +693,8 @@ Public Class NetPropertyClass
 					If currRow.Item(propName) <> masterRow.Item(propName, DataRowVersion.Original) Then
 						' The comparison uses the master's Original version, so flags still
 						' appear after UpdateMasterTable until the master accepts its changes.
-						' Chr(34) wraps the old value in double quotes, e.g. Orig = "5".
-						currRow.SetColumnError(propName, "Orig = " & Chr(34) & masterRow.Item(propName, DataRowVersion.Original) & Chr(34))
+						' The old value is wrapped in double quotes, e.g. Orig = "5".
+						currRow.SetColumnError(propName, "Orig = " & ControlChars.Quote & masterRow.Item(propName, DataRowVersion.Original) & ControlChars.Quote)
 						currRow.RowError = "Net has been modified"
 					End If
 				Next
