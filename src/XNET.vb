@@ -206,7 +206,7 @@ Module XNET
         Dim last As Integer = arrNetNameList.Count - 1
         Dim num As Integer
         Dim tmpstr As String
-        Dim tmpstr2 As String
+        Dim strHeadNet As String
         Dim tmpConnectedNets As String
         Dim tmpArr() As String
         Dim arrCons As New ArrayList
@@ -280,15 +280,15 @@ Module XNET
         While i <= last
             tmpDiffPairName = ""
             num = 0
-            tmpstr2 = arrNetNameList.Item(i)
-            tmpConnectedNets = FindConnectedNet(tmpstr2, hashSeriesRCNets, hashXNets)
-            arrCons.Add(tmpstr2)
+            strHeadNet = arrNetNameList.Item(i)
+            tmpConnectedNets = FindConnectedNet(strHeadNet, hashSeriesRCNets, hashXNets)
+            arrCons.Add(strHeadNet)
 
             ' Extra spaces give empty tokens. They never match a listed net and are skipped, and
             ' so is the head net when parallel parts lead the chain back to it.
             tmpArr = tmpConnectedNets.Split(" ")
             For Each tmpstr In tmpArr
-                If arrNetNameList.Contains(tmpstr) And tmpstr <> tmpstr2 Then
+                If arrNetNameList.Contains(tmpstr) And tmpstr <> strHeadNet Then
                     arrNetNameList.Remove(tmpstr)           'Remove processed net from list
                     arrCons.Add(tmpstr)
                     ' This keeps last equal to Count - 1 after each removal.
@@ -303,7 +303,7 @@ Module XNET
 
                 If bolHasEtchLength Then
                     Dim row As DataRow
-                    HighestConnectedNet = tmpstr2
+                    HighestConnectedNet = strHeadNet
                     HighNum = 0
                     For Each tmpstr In arrCons
                         row = np.dvPropertiesTable.Table.Rows.Find(tmpstr)
@@ -378,8 +378,8 @@ Module XNET
             If arrCons.Count > 0 Then arrCons.Clear()
 
             ' The head net is removed last.
-            If arrNetNameList.Contains(tmpstr2) Then
-                arrNetNameList.Remove(tmpstr2)
+            If arrNetNameList.Contains(strHeadNet) Then
+                arrNetNameList.Remove(strHeadNet)
                 last -= 1
             Else
                 MsgBox("Error " & "5")
