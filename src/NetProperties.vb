@@ -509,7 +509,7 @@ Module NetProperties
                                            )
         Dim strItem As String
         Dim PropDetails As New NetlistProperty
-        Dim strChangedProperties As New Hashtable
+        Dim hshChangedProperties As New Hashtable
         Dim PropColumn As DataColumn
         Dim PropertyRow As DataRow
         Dim PropTable As Hashtable
@@ -526,16 +526,16 @@ Module NetProperties
                             PropDetails.npKey = strItem
                             PropDetails.npName = CType(PropertyRow.Item("NET_NAME"), String)
                             PropDetails.npValue = CType(PropertyRow.Item(strItem, DataRowVersion.Current), String)
-                            If strChangedProperties.Contains(PropDetails.npKey) Then
-                                PropTable = CType(strChangedProperties.Item(PropDetails.npKey), Hashtable)
+                            If hshChangedProperties.Contains(PropDetails.npKey) Then
+                                PropTable = CType(hshChangedProperties.Item(PropDetails.npKey), Hashtable)
                                 ' NET_NAME is unique, so each net is added once per property and
                                 ' Hashtable.Add never meets a duplicate key.
                                 PropTable.Add(PropDetails.npName, PropDetails)
-                                strChangedProperties.Item(PropDetails.npKey) = PropTable
+                                hshChangedProperties.Item(PropDetails.npKey) = PropTable
                             Else
                                 PropTable = New Hashtable
                                 PropTable.Add(PropDetails.npName, PropDetails)
-                                strChangedProperties.Add(PropDetails.npKey, PropTable)
+                                hshChangedProperties.Add(PropDetails.npKey, PropTable)
                             End If
                         End If
                     End If
@@ -543,11 +543,11 @@ Module NetProperties
             End If
         Next
 
-        OutputPropertyData(strChangedProperties, strSWPFile)
+        OutputPropertyData(hshChangedProperties, strSWPFile)
 
         PropDetails = Nothing
-        strChangedProperties.Clear()
-        strChangedProperties = Nothing
+        hshChangedProperties.Clear()
+        hshChangedProperties = Nothing
 
     End Sub
     Private Sub OutputCurrentPropertyData(ByRef NetProperties As NetPropertyClass, _
@@ -557,22 +557,22 @@ Module NetProperties
                                          )
         Dim strItem As String
         Dim PropDetails As New NetlistProperty
-        Dim strCurrentProperties As New Hashtable
+        Dim hshCurrentProperties As New Hashtable
         Dim PropColumn As DataColumn
         Dim PropertyRow As DataRow
         Dim PropTable As Hashtable
-        Dim IterationCol As DataView
+        Dim IterationView As DataView
 
         ' The filtered view holds only the selected property columns and the displayed nets, so
         ' the displayed save types write just those.
         If boolDisplayedOnly Then
-            IterationCol = NetProperties.dvFilteredPropertiesTable
+            IterationView = NetProperties.dvFilteredPropertiesTable
         Else
-            IterationCol = NetProperties.dvPropertiesTable
+            IterationView = NetProperties.dvPropertiesTable
         End If
 
-        For Each PropertyRow In IterationCol.Table.Rows
-            For Each PropColumn In IterationCol.Table.Columns
+        For Each PropertyRow In IterationView.Table.Rows
+            For Each PropColumn In IterationView.Table.Columns
                 strItem = PropColumn.ToString
                 If Not NetProperties.CustomProperties.Contains(strItem) Then
                     ' The NET_NAME column is never written as a property. With boolAssigned set,
@@ -581,25 +581,25 @@ Module NetProperties
                         PropDetails.npKey = strItem
                         PropDetails.npName = CType(PropertyRow.Item("NET_NAME"), String)
                         PropDetails.npValue = CType(PropertyRow.Item(strItem, DataRowVersion.Current), String)
-                        If strCurrentProperties.Contains(PropDetails.npKey) Then
-                            PropTable = CType(strCurrentProperties.Item(PropDetails.npKey), Hashtable)
+                        If hshCurrentProperties.Contains(PropDetails.npKey) Then
+                            PropTable = CType(hshCurrentProperties.Item(PropDetails.npKey), Hashtable)
                             PropTable.Add(PropDetails.npName, PropDetails)
-                            strCurrentProperties.Item(PropDetails.npKey) = PropTable
+                            hshCurrentProperties.Item(PropDetails.npKey) = PropTable
                         Else
                             PropTable = New Hashtable
                             PropTable.Add(PropDetails.npName, PropDetails)
-                            strCurrentProperties.Add(PropDetails.npKey, PropTable)
+                            hshCurrentProperties.Add(PropDetails.npKey, PropTable)
                         End If
                     End If
                 End If
             Next
         Next
 
-        OutputPropertyData(strCurrentProperties, strSWPFile)
+        OutputPropertyData(hshCurrentProperties, strSWPFile)
 
         PropDetails = Nothing
-        strCurrentProperties.Clear()
-        strCurrentProperties = Nothing
+        hshCurrentProperties.Clear()
+        hshCurrentProperties = Nothing
 
     End Sub
 #End Region

@@ -152,11 +152,11 @@ Public Class NetlistHashTableClass
 		Dim keysList As ArrayList = New ArrayList
 		Dim strId As String
 		Dim ent As DictionaryEntry
-		Dim strNetId As IDictionaryEnumerator = _NetlistHashTable.GetEnumerator
+		Dim NetEnum As IDictionaryEnumerator = _NetlistHashTable.GetEnumerator
 
 		'Place all enumerators into array list to remove concurrency related exceptions.
-		While strNetId.MoveNext
-			ent = CType(strNetId.Current, DictionaryEntry)
+		While NetEnum.MoveNext
+			ent = CType(NetEnum.Current, DictionaryEntry)
 			keysList.Add(ent.Key)
 		End While
 
@@ -179,11 +179,11 @@ Public Class NetlistHashTableClass
 		Dim strId As String
 
 		REM  Place all enumerators into array list to remove concurrency related exceptions.
-		Dim strNetId As IDictionaryEnumerator = _NetlistHashTable.GetEnumerator
+		Dim NetEnum As IDictionaryEnumerator = _NetlistHashTable.GetEnumerator
 		' The keys are copied first because assigning Item while the Hashtable is being
 		' enumerated invalidates the enumerator.
-		While strNetId.MoveNext
-			ent = CType(strNetId.Current, DictionaryEntry)
+		While NetEnum.MoveNext
+			ent = CType(NetEnum.Current, DictionaryEntry)
 			keysList.Add(ent.Key)
 		End While
 		REM  Iterate through array list, retrieve item from array and use as key for net hash table
@@ -536,9 +536,9 @@ Public Class NetPropertyClass
 		NetTable.Clear()
 		NonSelectedNetTable.Clear()
 
-		Dim strNetId As IDictionaryEnumerator = NetListHashTable.GetEnumerator
-		While strNetId.MoveNext
-			ent = CType(strNetId.Current, DictionaryEntry)
+		Dim NetEnum As IDictionaryEnumerator = NetListHashTable.GetEnumerator
+		While NetEnum.MoveNext
+			ent = CType(NetEnum.Current, DictionaryEntry)
 			' Both lists start with every net, so all nets begin as non-selected.
 			' ArrayList.Sort orders the strings by the current culture.
 			NetTable.Add(ent.Key.ToString())
