@@ -748,7 +748,7 @@ Module DifferenceNDisplay
 
             FirstPinName = FirstNetlistItem.PinName.ToString
             ' Net names are padded here, so joining two of them gives two aligned columns.
-            FirstNetName = FirstNetlistItem.NetName.ToString.PadRight(intMaxNetNameLen)
+            FirstNetName = FirstNetlistItem.NetName.PadRight(intMaxNetNameLen)
             DisplayField = FirstNetlistItem.DisplayField
 
             'display pin name
@@ -768,7 +768,7 @@ Module DifferenceNDisplay
 
                 If (FirstPinName = SecondPinName) Then
                     'pin names match
-                    SecondNetName = SecondNetlistItem.NetName.ToString.PadRight(intMaxNetNameLen)
+                    SecondNetName = SecondNetlistItem.NetName.PadRight(intMaxNetNameLen)
 
                     If DisplayField = SecondNetlistItem.DisplayField Then
                         'No changes between both netlists for this pin, just display the pin connected to the original net.
@@ -1082,7 +1082,7 @@ Module DifferenceNDisplay
 
                     'output the pin and associate it with the net name at the end of the line.
 
-                    Pin = NetlistItem.PinName.ToString.PadRight(intMaxPinNameLen)
+                    Pin = NetlistItem.PinName.PadRight(intMaxPinNameLen)
                     textDisplay.Append(Pin)
 
                     If boolShowPinDescription Then
@@ -1117,10 +1117,10 @@ Module DifferenceNDisplay
                             End If
                         End If
 
-                        PinDescription = PinDescription.ToString.PadRight(intMaxPinDescriptionLen)
+                        PinDescription = PinDescription.PadRight(intMaxPinDescriptionLen)
                         textDisplay.Append(PinDescription)
 
-                        PinDirectionText = PinDirectionText.ToString.PadRight(16)
+                        PinDirectionText = PinDirectionText.PadRight(16)
                         textDisplay.Append(PinDirectionText)
 
                     End If
@@ -1300,7 +1300,7 @@ Module DifferenceNDisplay
                 PinItem = CType(ThePartPinHashTable(PinKey), PinItem)
 
                 'find the number of characters used for the pin name, find the longest pin name
-                StringLen = PinItem.PinName.ToString.Length
+                StringLen = PinItem.PinName.Length
                 If StringLen > intMaxPinDescriptionLen Then
                     intMaxPinDescriptionLen = StringLen
                 End If
@@ -1332,13 +1332,13 @@ Module DifferenceNDisplay
             'only interested in pins (displayed pins) every non zero pin number
             If NetlistItem.DisplayField Then
                 'find the number of characters used for the pin name, find the longest pin name
-                StringLen = NetlistItem.PinName.ToString.Length
+                StringLen = NetlistItem.PinName.Length
                 If StringLen > intMaxPinNameLen Then
                     intMaxPinNameLen = StringLen
                 End If
 
                 'find the number of characters used for the netname, find the longest netname
-                StringLen = NetlistItem.NetName.ToString.Length
+                StringLen = NetlistItem.NetName.Length
                 If StringLen > intMaxNetNameLen Then
                     intMaxNetNameLen = StringLen
                 End If

@@ -57,7 +57,7 @@ Module NetLengthExplorer
                     Do While (Not fInput.Peek() = -1) And (Not CPFound)
                         ' The scan stops at the first header line. If none is found the whole file
                         ' is used up here, lastColumn becomes -1 and no values are read.
-                        strInputData = fInput.ReadLine().ToString()
+                        strInputData = fInput.ReadLine()
                         ' Reset for every line so that, once the header is found, intColumnCount
                         ' holds that header's column count.
                         intColumnCount = 0
@@ -127,7 +127,7 @@ Module NetLengthExplorer
 
                     ' Input the CP values to the hashtable
                     Do While (Not fInput.Peek() = -1)
-                        strInputData = fInput.ReadLine().ToString()
+                        strInputData = fInput.ReadLine()
                         ' Blank lines are skipped, and so is a line identical to the one just
                         ' before it. strOldString is updated for every line, so only consecutive
                         ' repeats are dropped.
