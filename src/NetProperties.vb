@@ -197,7 +197,6 @@ Module NetProperties
         Dim FilteredTable As DataTable = dvPropTable.Table.Copy
         Dim strColumn As String
 
-
         For Each strColumn In NonSelectedProperties
             If FilteredTable.Columns.Contains(strColumn) Then
                 FilteredTable.Columns.Remove(strColumn)
